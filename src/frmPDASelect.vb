@@ -1,0 +1,6 @@
+''' <summary>
+''' Dialog for confirming the auto-detected device model, with Exit and Confirm menu items.
+''' </summary>
+Public Class frmPDASelect
+
+End Class
