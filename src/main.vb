@@ -36,7 +36,7 @@ Module main
             MySettings = New Settings
 
             writeToLog(">> PROGRAM STARTED")
-            writeToLog("Executable v" & main.version)
+            writeToLog("Executable v" & version)
             ' The expiry check runs before the Outlook session is opened and before the main form
             ' is created.
             itsTimeYouWereGoing()
@@ -70,7 +70,7 @@ Module main
                 txt &= vbCrLf & "[" & theException.Message & vbCrLf & vbCrLf & theException.StackTrace & "]"
             End If
 
-            If main.MySettings.TSdebugMode.currentValue = True Then
+            If MySettings.TSdebugMode.currentValue = True Then
                 errorText = txt
             End If
 
@@ -82,7 +82,7 @@ Module main
                 myDialog.Dispose()
                 ' Once the modal dialog closes, the main form is repainted so no leftover dialog
                 ' area stays on screen.
-                If frmMain.Focused Then
+                If frmMain IsNot Nothing AndAlso frmMain.Focused Then
                     frmMain.BringToFront()
                     frmMain.Refresh()
                     Application.DoEvents()
@@ -113,6 +113,21 @@ Module main
         answer = answer Or killProcessIfRunning("APLauncher.exe")
         answer = answer Or killProcessIfRunning("CustAPLauncher.exe")
         answer = answer Or killProcessIfRunning("QuickDial.exe")
+        Return answer
+    End Function
+
+    ''' <summary>
+    ''' Ends every bto_* process, so that none of them holds a BRN file that is about to be rewritten.
+    ''' </summary>
+    Function killGarnoliaProcesses() As Boolean
+        Dim answer As Boolean = False
+        For Each proc As ProcessManager.Process In ProcessManager.Process.GetProcesses()
+            If proc.ToString().ToUpper().StartsWith("BTO_") Then
+                writeToLog("Terminating process: " & proc.ToString())
+                proc.Kill()
+                answer = True
+            End If
+        Next
         Return answer
     End Function
 
@@ -410,7 +425,7 @@ Module main
         ' new version of playing them with no waiting.
     End Sub
 
-    Sub playSound(ByVal s As Sounds, ByVal waitForEnd As Boolean)
+    Sub playSound(ByVal s As Sounds, Optional ByVal waitForEnd As Boolean = False)
         Dim filename As String = ""
         Select Case s
             Case Sounds.CLICK
