@@ -7,7 +7,7 @@ Imports Microsoft.WindowsMobile.PocketOutlook
 
 ''' <summary>
 ''' Converts between image files and the headered raw RGB565 BRN format, and builds the cube and
-''' slide frames and face bitmaps. Faces and frames are created as Format16bppRgb565.
+''' slide frames and face bitmaps. Faces and frames are held as Format32bppRgb; RGB565 is only the file's format.
 ''' </summary>
 Public Class BrnReader
     Enum animationTypes
@@ -42,7 +42,7 @@ Public Class BrnReader
             Try
                 ' Load errors are swallowed. Success is judged only by whether m_bitmap ends up
                 ' set, and errorInfo is left unchanged.
-                m_bitmap = New Bitmap(fileName)
+                m_bitmap = New Bitmap(New MemoryStream(File.ReadAllBytes(fileName)))
             Catch ex As InvalidCastException
             Catch ex As Exception
             End Try
@@ -51,7 +51,7 @@ Public Class BrnReader
 
         If fileName.ToUpper.EndsWith("BMP") Then
             Try
-                m_bitmap = New Bitmap(fileName)
+                m_bitmap = New Bitmap(New MemoryStream(File.ReadAllBytes(fileName)))
             Catch ex As InvalidCastException
             Catch ex As Exception
             End Try
@@ -76,8 +76,8 @@ Public Class BrnReader
         Dim bWriter As System.IO.BinaryWriter = Nothing
 
         Try
-            ' Before processing, ensure that the input bitmap is 16bppRgb565, which it 
-            ' may not be depending on how it was extracted earlier.
+            ' Before processing, draw the input bitmap onto a 32-bit RGB bitmap, whatever format
+            ' it was extracted in; its pixels are turned into RGB565 as they are written.
 
             ' BmpToBrn input param always has process H and W set via the app settings 120x60 and 240x320 respectively
             ' Converting from GDIPlus bitmap to bitmap previously extracted from a GDI Wrapper
@@ -85,7 +85,7 @@ Public Class BrnReader
             ' This causes the incorrect bitmap stride and so the image shows as semi-garbled.
 
             bmpConvertedBitmap = New Drawing.Bitmap(bmpInput.Size.Width, bmpInput.Size.Height, _
-             Imaging.PixelFormat.Format16bppRgb565)
+             Imaging.PixelFormat.Format32bppRgb)
             Dim graphic As Graphics = Graphics.FromImage(bmpConvertedBitmap)
             graphic.DrawImage(bmpInput, 0, 0)
             graphic.Dispose()
@@ -100,9 +100,9 @@ Public Class BrnReader
         Try
             ' Attributes are reset to Normal so a read-only file can be deleted.
             ' FileMode.CreateNew below fails if the name still exists.
-            fileInf.Attributes = FileAttributes.Normal
-            fileInf.Refresh()
             If fileInf.Exists Then
+                fileInf.Attributes = FileAttributes.Normal
+                fileInf.Refresh()
                 fileInf.Delete()
             End If
         Catch ex As Exception
@@ -126,20 +126,33 @@ Public Class BrnReader
         bWriter.Write(Convert.ToInt16(16))                             ' Depth (always 16)
 
         ' Get pixel data
+        Dim bmpWidth As Integer = bmpConvertedBitmap.Width
+        Dim bmpHeight As Integer = bmpConvertedBitmap.Height
         Dim bmpImageData As System.Drawing.Imaging.BitmapData = _
-        bmpConvertedBitmap.LockBits(New Rectangle(0, 0, bmpConvertedBitmap.Width, bmpConvertedBitmap.Height), _
-        ImageLockMode.ReadOnly, PixelFormat.Format16bppRgb565)
-
-        ' VB array bounds are upper indices, so this buffer is one byte longer than stride *
-        ' height. Only the first stride * height bytes are copied and written.
-        Dim aPixels() As Byte = New Byte(CInt(bmpImageData.Stride * bmpConvertedBitmap.Height)) {}
-        System.Runtime.InteropServices.Marshal.Copy(bmpImageData.Scan0, aPixels, 0, bmpImageData.Stride * bmpConvertedBitmap.Height)
-
-        ' Write BRN bitmap image data
-        bWriter.Write(aPixels, 0, bmpImageData.Stride * bmpConvertedBitmap.Height)
+        bmpConvertedBitmap.LockBits(New Rectangle(0, 0, bmpWidth, bmpHeight), _
+        ImageLockMode.ReadOnly, PixelFormat.Format32bppRgb)
+        Dim aRGB() As Integer = New Integer(bmpWidth * bmpHeight - 1) {}
+        For row As Integer = 0 To bmpHeight - 1
+            System.Runtime.InteropServices.Marshal.Copy(IntPtr.Add(bmpImageData.Scan0, row * bmpImageData.Stride), aRGB, row * bmpWidth, bmpWidth)
+        Next
 
         ' Close off GDIPlus data - no longer needed
         bmpConvertedBitmap.UnlockBits(bmpImageData)
+
+        ' Each row holds little-endian RGB565 pixels, padded to a multiple of 4 bytes.
+        Dim rowBytes As Integer = ((bmpWidth * 2 + 3) \ 4) * 4
+        Dim aPixels() As Byte = New Byte(rowBytes * bmpHeight - 1) {}
+        For row As Integer = 0 To bmpHeight - 1
+            For col As Integer = 0 To bmpWidth - 1
+                Dim rgb As Integer = aRGB(row * bmpWidth + col)
+                Dim rgb565 As Integer = ((rgb >> 8) And &HF800) Or ((rgb >> 5) And &H7E0) Or ((rgb >> 3) And &H1F)
+                aPixels(row * rowBytes + col * 2) = CByte(rgb565 And &HFF)
+                aPixels(row * rowBytes + col * 2 + 1) = CByte(rgb565 >> 8)
+            Next
+        Next
+
+        ' Write BRN bitmap image data
+        bWriter.Write(aPixels, 0, aPixels.Length)
 
         ' Close final file and exit
         bWriter.Close()
@@ -182,8 +195,7 @@ Public Class BrnReader
 
         ' Work out padded length and read bytes
         paddedWidth = width * 2
-        ' BRN rows are padded to a 4-byte boundary, which matches the stride of a locked 16bpp
-        ' bitmap. Each pixel takes 2 bytes, so the test below fails only for an odd width, and
+        ' BRN rows are padded to a 4-byte boundary. Each pixel takes 2 bytes, so the test below fails only for an odd width, and
         ' that width gains one padding pixel. Width 241 gives 482 bytes (120.5 words), so each row
         ' becomes 484 bytes; width 240 keeps 480.
         pwidth = paddedWidth / 4
@@ -212,12 +224,22 @@ Public Class BrnReader
         Dim nativeArray As IntPtr = handle.AddrOfPinnedObject()
 
         Try
-            ' Allocate a new bitmap, taking into account only 16bpp will be supported
-            m_bitmap = New Bitmap(width, height, Imaging.PixelFormat.Format16bppRgb565)
+            ' Allocate a new 32-bit bitmap and widen each RGB565 pixel into it
+            m_bitmap = New Bitmap(width, height, Imaging.PixelFormat.Format32bppRgb)
             Dim bfUnlocked As Imaging.BitmapData
-            bfUnlocked = m_bitmap.LockBits(New Rectangle(0, 0, width, height), ImageLockMode.WriteOnly, Imaging.PixelFormat.Format16bppRgb565)
-            'Copy the data to the BitmapData array
-            System.Runtime.InteropServices.Marshal.Copy(data, 0, bfUnlocked.Scan0, data.Length)
+            bfUnlocked = m_bitmap.LockBits(New Rectangle(0, 0, width, height), ImageLockMode.WriteOnly, Imaging.PixelFormat.Format32bppRgb)
+            Dim rowRGB() As Integer = New Integer(width - 1) {}
+            For row As Integer = 0 To height - 1
+                For col As Integer = 0 To width - 1
+                    Dim rgb565 As Integer = data(row * paddedWidth + col * 2) Or (CInt(data(row * paddedWidth + col * 2 + 1)) << 8)
+                    Dim r As Integer = (rgb565 >> 11) And &H1F
+                    Dim g As Integer = (rgb565 >> 5) And &H3F
+                    Dim b As Integer = rgb565 And &H1F
+                    rowRGB(col) = &HFF000000 Or (((r << 3) Or (r >> 2)) << 16) Or (((g << 2) Or (g >> 4)) << 8) Or ((b << 3) Or (b >> 2))
+                Next
+                'Copy the row to the BitmapData array
+                System.Runtime.InteropServices.Marshal.Copy(rowRGB, 0, IntPtr.Add(bfUnlocked.Scan0, row * bfUnlocked.Stride), width)
+            Next
             m_bitmap.UnlockBits(bfUnlocked)
             ' When done, free pointer
             handle.Free()
@@ -264,7 +286,7 @@ Public Class BrnReader
         Dim degreesSide2 As Integer
 
 
-        bitmapOutput = New Bitmap(bitmapL.Size.Width, bitmapR.Size.Height, Imaging.PixelFormat.Format16bppRgb565)
+        bitmapOutput = New Bitmap(bitmapL.Size.Width, bitmapR.Size.Height, Imaging.PixelFormat.Format32bppRgb)
 
 
         Dim graph As Graphics = Graphics.FromImage(bitmapOutput)
@@ -718,7 +740,7 @@ Public Class BrnReader
             Dim iHeight As Integer = Convert.ToInt32(croppedBMPHeight)
 
             ' Set up the output bitmap which has no lower portion 
-            Dim outputBitmap As Bitmap = New Drawing.Bitmap(inputBitmap.Size.Width, (inputBitmap.Size.Height - iHeight), Imaging.PixelFormat.Format16bppRgb565)
+            Dim outputBitmap As Bitmap = New Drawing.Bitmap(inputBitmap.Size.Width, (inputBitmap.Size.Height - iHeight), Imaging.PixelFormat.Format32bppRgb)
 
             Dim graphic As Graphics = Graphics.FromImage(outputBitmap)
             graphic.DrawImage(inputBitmap, 0, 0, _
@@ -758,7 +780,7 @@ Public Class BrnReader
 
         ' Create the larger slide capacity bitmap with the width of bitmap1 + bitmap2 and
         ' height of bitmap1 + bitmap2 - to be reduced to window
-        fullSlideImage = New Bitmap((bitmap1.Size.Width + bitmap2.Size.Width), (bitmap1.Size.Height + bitmap2.Size.Height), Imaging.PixelFormat.Format16bppRgb565)
+        fullSlideImage = New Bitmap((bitmap1.Size.Width + bitmap2.Size.Width), (bitmap1.Size.Height + bitmap2.Size.Height), Imaging.PixelFormat.Format32bppRgb)
         graphic = Graphics.FromImage(fullSlideImage)
         graphic.DrawImage(bitmap1, 0, 0)
 
@@ -767,7 +789,7 @@ Public Class BrnReader
         graphic.Dispose()
 
         ' Create window (the return bitmap)
-        slideWindow = New Bitmap(width, height, Imaging.PixelFormat.Format16bppRgb565)
+        slideWindow = New Bitmap(width, height, Imaging.PixelFormat.Format32bppRgb)
         graphic2 = Graphics.FromImage(slideWindow)
 
         ' Draw the window from the large slide image onto the window      
@@ -787,7 +809,7 @@ Public Class BrnReader
         Dim filename As String = ""
 
         Try
-            outputBitmap = New Drawing.Bitmap(screenWidth, screenHeight, Imaging.PixelFormat.Format16bppRgb565)
+            outputBitmap = New Drawing.Bitmap(screenWidth, screenHeight, Imaging.PixelFormat.Format32bppRgb)
 
             Dim graphic As Graphics = Graphics.FromImage(outputBitmap)
 
@@ -828,7 +850,7 @@ Public Class BrnReader
         ' Generates the bitmap for the whole MH Menu face. 
         ' Assumes globals settings are parsed.
 
-        outputBitmap = New Drawing.Bitmap(screenWidth, screenHeight, Imaging.PixelFormat.Format16bppRgb565)
+        outputBitmap = New Drawing.Bitmap(screenWidth, screenHeight, Imaging.PixelFormat.Format32bppRgb)
         Dim bitmap As Bitmap = Nothing
 
         Dim graphic As Graphics = Graphics.FromImage(outputBitmap)

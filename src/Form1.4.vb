@@ -377,7 +377,8 @@ Partial Public Class Form1
   End Sub
 
 
-  Private Sub showSIP(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub showSIP(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+  Handles txtLAName.GotFocus, txtLAparams.GotFocus, txtLApath.GotFocus
 
     ipSip.Enabled = True
 
