@@ -1,0 +1,80 @@
+Imports System.Net
+
+Public Class WeatherTests
+    ''' <summary>Opens the location chooser from the Weather tab and lets choose drive it.</summary>
+    Private Shared Sub ChooseLocation(ByVal f As Form1, ByVal choose As Action(Of frmLocSelect))
+        Ui.Click(f.pbMenuWeather)
+        Ui.Answer = Function(d)
+                        If TypeOf d IsNot frmLocSelect Then Return False
+                        choose(CType(d, frmLocSelect))
+                        Return True
+                    End Function
+        f.btnLocation.PerformClick()
+    End Sub
+
+    Private Shared Function Items(ByVal combo As ComboBox) As List(Of String)
+        Return combo.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToList()
+    End Function
+
+    <Fact>
+    Sub LocationFromFileListsACountrysCitiesAndSaveReturnsTheChosenCity()
+        Ui.Run(Sub()
+                   Phone.Reset()
+                   Dim f As Form1 = Phone.Start()
+                   ChooseLocation(f, Sub(d)
+                                         d.cmbCountriesFromFile.SelectedItem = "France"
+                                         Assert.Equal({"Paris", "Lyon", "Marseille", "Toulouse"}, Items(d.cmbCitiesFromFile))
+                                         d.cmbCitiesFromFile.SelectedIndex = 1
+                                         d.MenuItem2.PerformClick()
+                                     End Sub)
+                   Assert.Equal("LYON", f.txtWeatherLocation.Text)
+                   Assert.Equal("EUR|FR|FR002|LYON", f.txtWeatherLocationCode.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub SaveRefusesABlankFieldWhenSetManually()
+        Ui.Run(Sub()
+                   Phone.Reset()
+                   Dim f As Form1 = Phone.Start()
+                   ChooseLocation(f, Sub(d)
+                                         d.chkCityCode.Checked = True
+                                         d.txtCityName.Text = "Nowhere"
+                                         d.txtCityCode.Text = " "
+                                         d.MenuItem2.PerformClick()
+                                         Assert.Contains("You must enter a city name/code", Ui.Shown.Last())
+                                         Assert.True(d.Visible)
+                                         d.MenuItem1.PerformClick()
+                                     End Sub)
+                   Assert.Equal("Paris, FR", f.txtWeatherLocation.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub LocationFromTheWebListsARegionsCountriesAndACountrysCities()
+        Dim server As Sockets.TcpListener = WeatherServer.WeatherServer.Start(0, Path.Combine(Phone.AppFolder(), "WeatherCities.xml"))
+        Dim direct As IWebProxy = WebRequest.DefaultWebProxy
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & CType(server.LocalEndpoint, IPEndPoint).Port & "/")
+        Try
+            Ui.Run(Sub()
+                       Phone.Reset()
+                       Dim f As Form1 = Phone.Start()
+                       ChooseLocation(f, Sub(d)
+                                             d.TabControl1.SelectedTab = d.TabPage2
+                                             d.cmbRegion.SelectedItem = "North America"
+                                             Assert.Equal({"Select A Country", "United States", "Canada"}, Items(d.cmbCountry))
+                                             d.cmbCountry.SelectedIndex = 2
+                                             Assert.Equal({"Select A City", "Toronto", "Vancouver", "Montreal"}, Items(d.cmbCity))
+                                             d.cmbCity.SelectedIndex = 3
+                                             d.MenuItem2.PerformClick()
+                                         End Sub)
+                       Assert.Single(Ui.Shown)
+                       Assert.Equal("MONTREAL", f.txtWeatherLocation.Text)
+                       Assert.Equal("NAM|CA|CA003|MONTREAL", f.txtWeatherLocationCode.Text)
+                   End Sub)
+        Finally
+            WebRequest.DefaultWebProxy = direct
+            server.Stop()
+        End Try
+    End Sub
+End Class
