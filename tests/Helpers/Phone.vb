@@ -14,6 +14,7 @@ Friend Module Phone
     Public ReadOnly PhoneIconColor As Color = Color.Yellow
     Public ReadOnly MailIconColor As Color = Color.Magenta
     Public ReadOnly AnnaColor As Color = Color.FromArgb(0, 255, 255)
+    Public ReadOnly SmallIconColor As Color = Color.Orange
 
     ''' <summary>The folder of the program and the contact store (the tests' output folder).</summary>
     Function AppFolder() As String
@@ -62,6 +63,8 @@ Friend Module Phone
         WritePng("/Windows/phone_HL.png", 120, 160, PhoneIconColor)
         WriteBrn("/Windows/mail.brn", 120, 160, MailIconColor)
         WriteBrn("/Windows/mail_HL.brn", 120, 160, MailIconColor)
+        WriteBrn("/Windows/smallicon.BRN", 60, 60, SmallIconColor)
+        WriteBrn("/Windows/smallicon_HL.BRN", 60, 60, SmallIconColor)
         WritePng(Path.Combine(AppFolder(), "anna.png"), 200, 150, AnnaColor)
         File.WriteAllText(Path.Combine(AppFolder(), "Contacts.xml"),
             "<contacts><contact id=""7"" fileAs=""Smith, Anna"" lastName=""Smith"" mobile=""07700 900123"" picture=""anna.png"" />" &

@@ -65,6 +65,15 @@ Friend Module Ui
         Next
     End Sub
 
+    ''' <summary>From now on a dialog of type T is answered by handle; others get the default.</summary>
+    Sub OnDialog(Of T As Form)(ByVal handle As Action(Of T))
+        Answer = Function(d)
+                     If TypeOf d IsNot T Then Return False
+                     handle(CType(d, T))
+                     Return True
+                 End Function
+    End Sub
+
     ''' <summary>The caption and every text a dialog shows, the message box's own text included.</summary>
     Function DialogText(ByVal f As Form) As String
         Dim texts As New List(Of String) From {f.Text}
@@ -114,6 +123,17 @@ Friend Module Ui
 
     Sub Click(ByVal c As Control)
         Raise(c, "OnClick", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Picks a file in the program's file chooser, folder by folder from the root, and presses Use.</summary>
+    Sub ChooseFile(ByVal d As frmFileSelect, ByVal ParamArray names() As String)
+        Dim node As TreeNode = d.TreeView1.Nodes(0)
+        For Each name As String In names
+            node.Expand()
+            node = node.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = name)
+        Next
+        d.TreeView1.SelectedNode = node
+        d.MenuItem2.PerformClick()
     End Sub
 
     ''' <summary>A tap at x, y of a control: the mouse button goes up there.</summary>

@@ -4,11 +4,7 @@ Public Class WeatherTests
     ''' <summary>Opens the location chooser from the Weather tab and lets choose drive it.</summary>
     Private Shared Sub ChooseLocation(ByVal f As Form1, ByVal choose As Action(Of frmLocSelect))
         Ui.Click(f.pbMenuWeather)
-        Ui.Answer = Function(d)
-                        If TypeOf d IsNot frmLocSelect Then Return False
-                        choose(CType(d, frmLocSelect))
-                        Return True
-                    End Function
+        Ui.OnDialog(choose)
         f.btnLocation.PerformClick()
     End Sub
 
