@@ -313,10 +313,10 @@ Partial Public Class Form1
                 ' Tapping the selected icon again does nothing, so pending text edits stay in the
                 ' boxes.
                 If tappedIcon.ID = currentALicon.ID Then Exit Sub
-                If currentALicon.IconChanged Then buildCubeFaceC()
                 ' This must run before currentALicon is replaced, because it writes the text boxes
-                ' into the current icon.
+                ' into the current icon, and before the face is rebuilt from it.
                 storeCurrentItems(cmbSelectedAPLauncher.SelectedIndex)
+                If currentALicon.IconChanged Then buildCubeFaceC()
             End If
             currentALicon = tappedIcon
             updateAPLauncherGUI()
@@ -331,8 +331,8 @@ Partial Public Class Form1
             If currentMHicon IsNot Nothing Then
                 If tappedIcon.ID = currentMHicon.ID Then Exit Sub
                 playSound(main.Sounds.CLICK)
-                If currentMHicon.IconChanged Then buildCubeFaceB()
                 storeCurrentItems(iconInfoArrayLists.MediaHubMini)
+                If currentMHicon.IconChanged Then buildCubeFaceB()
             End If
             currentMHicon = tappedIcon
             updateMHGUI()

@@ -7,6 +7,7 @@ Public Class frmFileSelect
     Const icoClose = 1
     Const icoFile = 2
     Dim filter As String
+    Dim chosenPath As String
     Public Sub New()
         MyBase.New()
         'This call is required by the Windows Form Designer.
@@ -64,8 +65,12 @@ Public Class frmFileSelect
             End If
         End If
     End Sub
+    ''' <summary>
+    ''' The node chosen when Use was pressed; kept then, as the tree may lose its selection once the
+    ''' dialog closes.
+    ''' </summary>
     Public Function selectedFilePath()
-        Return stripExtraSlash(TreeView1.SelectedNode.FullPath.ToString)
+        Return chosenPath
     End Function
     Private Sub TreeView1_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
         ' With no filter, Use is never disabled, so any node can be chosen.
@@ -174,6 +179,7 @@ Public Class frmFileSelect
     End Sub
     'Select
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        chosenPath = stripExtraSlash(TreeView1.SelectedNode.FullPath.ToString)
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

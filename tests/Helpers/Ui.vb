@@ -12,6 +12,7 @@ Friend Module Ui
     Private ReadOnly work As New BlockingCollection(Of Action)
     Private uiThread As Thread
     Private ReadOnly answered As New HashSet(Of Form)
+    Private dialogFailure As Exception
 
     ''' <summary>The text of each dialog shown since Run began, in order.</summary>
     Public Shown As New List(Of String)
@@ -30,10 +31,12 @@ Friend Module Ui
         work.Add(Sub()
                      Shown.Clear()
                      Answer = Nothing
+                     dialogFailure = Nothing
                      Try
                          body()
+                         failure = dialogFailure
                      Catch ex As Exception
-                         failure = ex
+                         failure = If(dialogFailure, ex)
                      Finally
                          Phone.Shutdown()
                          done.Set()
@@ -57,9 +60,14 @@ Friend Module Ui
             If f.Modal AndAlso f.Visible AndAlso answered.Add(f) Then
                 Shown.Add(DialogText(f))
                 f.BeginInvoke(New Action(Sub()
-                                             If Answer Is Nothing OrElse Not Answer(f) Then
-                                                 If Not Press(f, "Yes") Then Press(f, "OK")
-                                             End If
+                                             Try
+                                                 If Answer Is Nothing OrElse Not Answer(f) Then
+                                                     If Not Press(f, "Yes") Then Press(f, "OK")
+                                                 End If
+                                             Catch ex As Exception
+                                                 dialogFailure = ex
+                                                 f.Close()
+                                             End Try
                                          End Sub))
             End If
         Next
