@@ -286,7 +286,7 @@ Partial Public Class Form1
 
             'master switch for faceAB custom anims
 
-            MySettings.TSenableCustomAnims.currentValue = True
+            MySettings.TSenableCustomAnims.currentValue = enable
             MySettings.TSenableCustomAnims.writeToDisk()
             ' The deactivate button is available only while custom animations are on.
             btnDeactiveCubeAnim.Enabled = enable

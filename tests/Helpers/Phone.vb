@@ -109,6 +109,22 @@ Friend Module Phone
         End Using
     End Sub
 
+    ''' <summary>A running program of the given file name (a copy of sleep).</summary>
+    Function StartProgram(ByVal name As String) As Diagnostics.Process
+        Dim exe As String = Path.Combine(Path.GetTempPath(), name)
+        File.Copy("/bin/sleep", exe, True)
+        Diagnostics.Process.Start("chmod", "+x " & exe).WaitForExit()
+        Dim p As Diagnostics.Process = Diagnostics.Process.Start(exe, "60")
+        Threading.Thread.Sleep(200)
+        Return p
+    End Function
+
+    Sub EndAll(ByVal programs() As Diagnostics.Process)
+        For Each p As Diagnostics.Process In programs
+            If Not p.HasExited Then p.Kill()
+        Next
+    End Sub
+
     ''' <summary>What Sub Main does after its expiry check, then the start-up that activating the form runs.</summary>
     Function Start() As Form1
         main.MyBrnReader = New BrnReader

@@ -29,6 +29,28 @@ Public Class WeatherTests
     End Sub
 
     <Fact>
+    Sub SaveWritesTheWeatherSettings()
+        Ui.Run(Sub()
+                   Phone.Reset()
+                   Dim f As Form1 = Phone.Start()
+                   ChooseLocation(f, Sub(d)
+                                         d.cmbCountriesFromFile.SelectedItem = "Japan"
+                                         d.cmbCitiesFromFile.SelectedIndex = 1
+                                         d.MenuItem2.PerformClick()
+                                     End Sub)
+                   f.chkWeatherDLroam.Checked = True
+                   f.cmbCelsius.SelectedIndex = 0
+                   f.mnuSave.PerformClick()
+               End Sub)
+        Dim key As String = "Software\HTC\HTCHome\Weather\Settings"
+        Assert.Equal(1, CInt(Phone.GetValue(key, "AutoDownload")))
+        Assert.Equal(1, CInt(Phone.GetValue(key, "RoamDownload")))
+        Assert.Equal(0, CInt(Phone.GetValue(key, "Celsius")))
+        Assert.Equal("OSAKA", Phone.GetValue(key, "Location"))
+        Assert.Equal("ASI|JP|JP002|OSAKA", Phone.GetValue(key, "LocationCode"))
+    End Sub
+
+    <Fact>
     Sub SaveRefusesABlankFieldWhenSetManually()
         Ui.Run(Sub()
                    Phone.Reset()
