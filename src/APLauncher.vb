@@ -116,7 +116,7 @@ Public Class APLauncher
         newIcon.Type.currentValue = 0
         newIcon.Width.currentValue = 60
         newIcon.Height.currentValue = 60
-        newIcon.xPos.currentValue = i Mod 4 * 60
+        newIcon.xPos.currentValue = (i Mod 4) * 60
         ' "/" is floating division, so Floor is needed. For example, i = 5 gives 1.25, then 1, so
         ' yPos is 60.
         x = (i / 4)

@@ -112,6 +112,34 @@ Public Class BrnReaderTests
         Phone.AssertShows(frame, 125, 10, Color.Blue)
     End Sub
 
+    Private Shared Function FrameHeight(ByVal frame As String) As Integer
+        Return BitConverter.ToInt32(File.ReadAllBytes(frame), 4)
+    End Function
+
+    Private Sub AssertFrameShows(ByVal frame As String, ByVal c As Color)
+        Dim bmp As Bitmap = Nothing
+        Assert.True(reader.FileAsBitmap(frame, "", bmp))
+        Phone.AssertShows(bmp, 5, 5, c)
+    End Sub
+
+    <Fact>
+    Sub ExtendedAnimationWritesAFrameToEachOfTheThirtyThreePaths()
+        Ui.Run(Sub()
+                   Phone.Reset()
+                   For i As Integer = 19 To 33
+                       Phone.SetValues("Software\HTC\Biotouch\Biotouch", "Path" & i, "\Windows\bt_anim" & i & ".brn")
+                   Next
+                   Phone.Start()
+                   Dim err As String = ""
+                   Assert.True(main.MyBrnReader.CreateAnimation(BrnReader.animationTypes.Slide, True, err), err)
+                   ' Paths 1-18 take each face's six full frames, 19-33 the five frames that slide down.
+                   For i As Integer = 1 To 33
+                       Assert.Equal(i <= 18, FrameHeight("/Windows/bt_anim" & i & ".brn") = 320)
+                   Next
+                   AssertFrameShows("/Windows/bt_anim7.brn", Phone.MHColors(0))
+               End Sub)
+    End Sub
+
     <Fact>
     Sub AnimationWritesAFrameToEachOfTheEighteenPathsAndNeedsEveryFace()
         Ui.Run(Sub()
@@ -119,11 +147,11 @@ Public Class BrnReaderTests
                    Dim f As Form1 = Phone.Start()
                    Dim err As String = ""
                    Assert.True(main.MyBrnReader.CreateAnimation(BrnReader.animationTypes.Cube, True, err), err)
+                   ' Paths 1-12 take each face's full frames, 13-18 the frames that slide down.
                    For i As Integer = 1 To 18
-                       Dim frame As String = "/Windows/bt_anim" & i & ".brn"
-                       Assert.True(File.Exists(frame), frame)
-                       Assert.Equal(240, BitConverter.ToInt32(File.ReadAllBytes(frame), 0))
+                       Assert.Equal(i <= 12, FrameHeight("/Windows/bt_anim" & i & ".brn") = 320)
                    Next
+                   AssertFrameShows("/Windows/bt_anim5.brn", Phone.MHColors(0))
 
                    f.pbCubeA0.Image = Nothing
                    Assert.False(main.MyBrnReader.CreateAnimation(BrnReader.animationTypes.Cube, True, err))
