@@ -14,9 +14,9 @@ Public Class HomeTests
                    Next
                    f.mnuHome.PerformClick()
 
-                   Ui.Wait(1100)
+                   Ui.Wait(1500)
                    Dim before As Image = f.pbCubeAnimPreview.Image
-                   Ui.Wait(1100)
+                   Ui.Wait(1500)
                    Assert.NotSame(before, f.pbCubeAnimPreview.Image)
                End Sub)
     End Sub
