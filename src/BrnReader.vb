@@ -7,7 +7,8 @@ Imports Microsoft.WindowsMobile.PocketOutlook
 
 ''' <summary>
 ''' Converts between image files and the headered raw RGB565 BRN format, and builds the cube and
-''' slide frames and face bitmaps. Faces and frames are held as Format32bppRgb; RGB565 is only the file's format.
+''' slide frames and face bitmaps. Faces and frames are held as Format32bppRgb; RGB565 is only
+''' the file's format.
 ''' </summary>
 Public Class BrnReader
     Enum animationTypes
@@ -195,8 +196,8 @@ Public Class BrnReader
 
         ' Work out padded length and read bytes
         paddedWidth = width * 2
-        ' BRN rows are padded to a 4-byte boundary. Each pixel takes 2 bytes, so the test below fails only for an odd width, and
-        ' that width gains one padding pixel. Width 241 gives 482 bytes (120.5 words), so each row
+        ' BRN rows are padded to a 4-byte boundary. Each pixel takes 2 bytes, so the test below
+        ' fails only for an odd width, and that width gains one padding pixel. Width 241 gives 482 bytes (120.5 words), so each row
         ' becomes 484 bytes; width 240 keeps 480.
         pwidth = paddedWidth / 4
         ipwidth = System.Math.Ceiling(pwidth)
