@@ -199,6 +199,14 @@ Partial Public Class Form1
         Catch ex As Exception
             MessageBox.Show("Could not save weather settings - is HTC Homeplug installed? " & vbCrLf & ex.Message)
         End Try
+        'QuickDial
+        Try
+            For Each rk As regKey In MySettings.QD
+                rk.writeToDisk()
+            Next
+        Catch ex As Exception
+            MessageBox.Show("Could not save QuickDial settings! " & vbCrLf & ex.Message)
+        End Try
         'save cube settings
         Try
             ' Saved starts at True and is ANDed with each result, so one failing cube makes the

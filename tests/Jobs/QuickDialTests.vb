@@ -44,7 +44,10 @@ Public Class QuickDialTests
                    Assert.Equal(0, CInt(main.MySettings.QD(0).currentValue))
                    Assert.Equal("", f.lblQDcontactName.Text)
                    Phone.AssertShows(f.pbCubeA0.Image, 10 + 36, 11 + 38, Phone.QDColor)
+                   f.mnuSave.PerformClick()
                End Sub)
+        Assert.Equal(0, CInt(Phone.GetValue("Software\HTC\Quickdial\Contacts", "0")))
+        Assert.Equal(9, CInt(Phone.GetValue("Software\HTC\Quickdial\Contacts", "4")))
     End Sub
 
     <Fact>
