@@ -435,7 +435,7 @@ Partial Public Class Form1
     Return Nothing
   End Function
 
-  Private Sub chkWeatherDL_CheckStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkWeatherDL.CheckStateChanged
+  Private Sub chkWeatherDL_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkWeatherDL.CheckedChanged
     chkWeatherDLroam.Enabled = chkWeatherDL.Checked
   End Sub
 
@@ -467,8 +467,12 @@ Handles llThread.Click, llBeer.Click
 
   Private Sub cmbApp1_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbApp1.EnabledChanged
     ' While the combo is disabled, the path controls are always editable. Re-enabling it restores
-    ' the state that matches its selection.
-    If cmbApp1.Enabled = False Then
+    ' the state that matches its selection. A modal dialog that disables the whole form, as Mono
+    ' does, changes nothing: its two changes, as it opens and as it closes, are skipped.
+    Static formDisabled As Boolean
+    If Not Me.Enabled Or formDisabled Then
+      formDisabled = Not Me.Enabled
+    ElseIf cmbApp1.Enabled = False Then
       txtMHpath.Enabled = True
       btnMHAppOpen.Enabled = True
     Else

@@ -345,7 +345,7 @@ Public Class regKey
             End If
 
             ' With Object operands this also matches an empty string and 0, so a stored empty
-            ' string comes back as Nothing.
+            ' string or 0 comes back as Nothing, or as 0 for Int32.
             If resultValue = Nothing Then
 
                 Select Case m_valuetype

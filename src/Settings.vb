@@ -269,7 +269,7 @@ Public Class Settings
         End If
         WAutoDownload = New regKey(tempregkey, "AutoDownload", 1, Q, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
         WRoamDownload = New regKey(tempregkey, "RoamDownload", 0, Q, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
-        WCelsius = New regKey(tempregkey, "Celsius", "1", Q, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
+        WCelsius = New regKey(tempregkey, "Celsius", "1", Q, "", "This is an unknown setting value.", TypeCode.Int32, TriState.UseDefault, "")
         WLocation = New regKey(tempregkey, "Location", "London, UK", Q, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
         WLocationCode = New regKey(tempregkey, "LocationCode", "EUR|UK|UK001|LONDON", Q, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
 

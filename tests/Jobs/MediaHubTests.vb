@@ -26,6 +26,18 @@ Public Class MediaHubTests
                    Assert.EndsWith("wmplayer.exe", CStr(hub1.Path.currentValue))
                    f.mnuHome.PerformClick()
                    Phone.AssertShows(f.pbCubeB0.Image, 5, 5, Color.White)
+
+                   Ui.Click(f.pbCubeB0)
+                   Ui.Tap(f.pbHubIcon, 30, 5)
+                   f.cmbApp1.SelectedIndex = 2
+                   f.txtMHpath.Text = "\Windows\player.lnk"
+                   Ui.OnDialog(Of frmFileSelect)(Sub(d) d.MenuItem1.PerformClick())
+                   f.btnMHAppOpen.PerformClick()
+                   Assert.Equal("\Windows\player.lnk", f.txtMHpath.Text)
+                   f.mnuSave.PerformClick()
                End Sub)
+        Dim player As String = CStr(Phone.GetValue("Software\HTC\Biotouch\MediaHubMini\App1_1", "Path"))
+        Assert.EndsWith("Windows\player.lnk", player)
+        Assert.Equal((player.Length + 2) & "#""" & player & """", File.ReadAllText("/Windows/VJTarget.lnk"))
     End Sub
 End Class

@@ -29,20 +29,26 @@ Public Class WeatherTests
     End Sub
 
     <Fact>
-    Sub SaveWritesTheWeatherSettings()
+    Sub SaveWritesTheWeatherSettingsAndTheNextStartShowsThem()
+        Dim key As String = "Software\HTC\HTCHome\Weather\Settings"
         Ui.Run(Sub()
                    Phone.Reset()
+                   Phone.SetValues(key, "RoamDownload", 1)
                    Dim f As Form1 = Phone.Start()
+                   Assert.True(f.chkWeatherDLroam.Enabled)
+                   Assert.True(f.chkWeatherDLroam.Checked)
                    ChooseLocation(f, Sub(d)
                                          d.cmbCountriesFromFile.SelectedItem = "Japan"
                                          d.cmbCitiesFromFile.SelectedIndex = 1
                                          d.MenuItem2.PerformClick()
                                      End Sub)
-                   f.chkWeatherDLroam.Checked = True
                    f.cmbCelsius.SelectedIndex = 0
                    f.mnuSave.PerformClick()
+                   Phone.Shutdown()
+                   f = Phone.Start()
+                   Assert.Equal("Fahrenheit", f.cmbCelsius.Text)
+                   Assert.Contains("Your settings have been saved", Ui.Shown.Last())
                End Sub)
-        Dim key As String = "Software\HTC\HTCHome\Weather\Settings"
         Assert.Equal(1, CInt(Phone.GetValue(key, "AutoDownload")))
         Assert.Equal(1, CInt(Phone.GetValue(key, "RoamDownload")))
         Assert.Equal(0, CInt(Phone.GetValue(key, "Celsius")))
