@@ -170,11 +170,15 @@ Public Class frmLocSelect
         'all done - enable all handlers
         initialised = True
 
+        ' The first country was selected above while the handlers were off, so its cities are
+        ' listed now.
+        cmbCountriesFromFile_SelectedIndexChanged(Me, EventArgs.Empty)
+
     End Sub
 
     ''' <summary>
     ''' When the box is unchecked, a city must have been chosen in one of the combos first, since
-    ''' currentCity starts as Nothing.
+    ''' currentCity starts as Nothing; save refuses to close without one.
     ''' </summary>
     Public Function selectedCode() As String
         If chkCityCode.Checked Then
@@ -303,7 +307,7 @@ Public Class frmLocSelect
                             ' Drops the last four characters of the name attribute, so a
                             ' 10-character name keeps its first 6. A name shorter than four
                             ' characters throws here, and the Catch below then stops filling the
-                            ' list.
+                            ' list and closes the file.
                             c.name = n.Substring(0, n.Length - 4)
                             c.code = x.GetAttribute("loca")
                             If c.name <> "" And c.code <> "" Then
@@ -323,6 +327,7 @@ Public Class frmLocSelect
             cmbCitiesFromFile.SelectedIndex = 0
 
         Catch Ex As Exception
+            If x IsNot Nothing Then x.Close()
             MessageBox.Show("Couldn't read data from XML file \App_Path\WeatherCities.xml")
             Cursor.Current = Cursors.Default
             Exit Sub
@@ -336,7 +341,8 @@ Public Class frmLocSelect
     'handle changes in city
     Private Sub cmbCitiesFromFile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbCitiesFromFile.SelectedIndexChanged
         ' Combo items and fileCities are added together, so a combo index is also the index of the
-        ' matching city object. An index of -1 has no entry in fileCities.
+        ' matching city object. An index of -1, once the list is cleared, has no entry in fileCities.
+        If cmbCitiesFromFile.SelectedIndex < 0 Then Exit Sub
         currentCity = CType(fileCities.Item(cmbCitiesFromFile.SelectedIndex()), city)
     End Sub
 
@@ -394,6 +400,7 @@ Public Class frmLocSelect
 
                 End Select
             End While
+            x.Close()
         Catch Ex As Exception
             ' A failure part way through keeps the countries read so far, and both lists stay
             ' aligned.
@@ -453,6 +460,7 @@ Public Class frmLocSelect
 
                 End Select
             End While
+            x.Close()
         Catch Ex As Exception
             MessageBox.Show("Couldn't read data - check Internet connection")
         End Try
@@ -493,8 +501,8 @@ Public Class frmLocSelect
     Private Sub cmbCountry_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbCountry.SelectedIndexChanged
         Dim b As Boolean
 
-        'ignore initial option
-        If cmbCountry.SelectedIndex = 0 Then Exit Sub
+        ' The list holds only countries, so index 0 is the first of them; -1 is the cleared list.
+        If cmbCountry.SelectedIndex < 0 Then Exit Sub
 
         'set current country object
         currentCountry = CType(countries(cmbCountry.SelectedIndex), country)
@@ -505,8 +513,8 @@ Public Class frmLocSelect
     End Sub
 
     Private Sub cmbCity_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbCity.SelectedIndexChanged
-        'ignore initial option
-        If cmbCity.SelectedIndex = 0 Then Exit Sub
+        ' As with countries, only the cleared list (-1) is ignored.
+        If cmbCity.SelectedIndex < 0 Then Exit Sub
 
         'set current city object
         currentCity = CType(cities(cmbCity.SelectedIndex), city)
@@ -523,6 +531,11 @@ Public Class frmLocSelect
                 "or clear the checkbox.")
                 Exit Sub
             End If
+        ElseIf currentCity Is Nothing Then
+            ' selectedCode and selectedCity read currentCity, so a city must have been chosen.
+            MessageBox.Show("You must choose a city" & vbCrLf & _
+            "or enter a city name/code.")
+            Exit Sub
         End If
         ' The caller of ShowDialog reads this result to decide whether to use selectedCode and
         ' selectedCity.

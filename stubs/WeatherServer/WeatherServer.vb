@@ -2,8 +2,8 @@
 ' cities. It answers, as an HTTP proxy would, the two requests the program makes:
 '   favoriteCountries.asp?region=R            -> <country name=".." code=".."/> elements
 '   favoriteCities.asp?region=R&country=C     -> <city display=".." code=".."/> elements
-' from the cities of WeatherCities.xml, whose codes start "REGION|COUNTRY|". Each list starts with
-' a prompt row, which the program skips. Run: mono WeatherServer.exe [port] [WeatherCities.xml],
+' from the cities of WeatherCities.xml, whose codes start "REGION|COUNTRY|". Each list holds only
+' countries or cities, no prompt row. Run: mono WeatherServer.exe [port] [WeatherCities.xml],
 ' then start the program with http_proxy=http://127.0.0.1:port/
 Imports System.IO
 Imports System.Net
@@ -70,7 +70,7 @@ Public Module WeatherServer
         Dim reply As New StringBuilder("<?xml version=""1.0""?>")
         Dim seen As New List(Of String)
         If url.Contains("favoriteCountries.asp") Then
-            reply.Append("<countries><country name=""Select a country"" code=""XXX"" />")
+            reply.Append("<countries>")
             For Each city As XmlElement In doc.SelectNodes("//city")
                 Dim code() As String = city.GetAttribute("loca").Split("|"c)
                 If code.Length > 1 AndAlso code(0) = region AndAlso Not seen.Contains(code(1)) Then
@@ -80,7 +80,7 @@ Public Module WeatherServer
             Next
             reply.Append("</countries>")
         ElseIf url.Contains("favoriteCities.asp") Then
-            reply.Append("<cities><city display=""Select a city"" code=""XXX"" />")
+            reply.Append("<cities>")
             For Each city As XmlElement In doc.SelectNodes("//city")
                 Dim code() As String = city.GetAttribute("loca").Split("|"c)
                 Dim name As String = city.GetAttribute("name")

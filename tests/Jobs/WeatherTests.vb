@@ -18,6 +18,8 @@ Public Class WeatherTests
                    Phone.Reset()
                    Dim f As Form1 = Phone.Start()
                    ChooseLocation(f, Sub(d)
+                                         Assert.Equal("Argentina", d.cmbCountriesFromFile.Text)
+                                         Assert.NotEmpty(Items(d.cmbCitiesFromFile))
                                          d.cmbCountriesFromFile.SelectedItem = "France"
                                          Assert.Equal({"Paris", "Lyon", "Marseille", "Toulouse"}, Items(d.cmbCitiesFromFile))
                                          d.cmbCitiesFromFile.SelectedIndex = 1
@@ -57,10 +59,21 @@ Public Class WeatherTests
     End Sub
 
     <Fact>
-    Sub SaveRefusesABlankFieldWhenSetManually()
+    Sub SaveRefusesABlankManualFieldOrNoCity()
+        Dim cities As String = Path.Combine(Phone.AppFolder(), "WeatherCities.xml")
         Ui.Run(Sub()
                    Phone.Reset()
                    Dim f As Form1 = Phone.Start()
+                   File.Move(cities, cities & ".away")
+                   Try
+                       ChooseLocation(f, Sub(d)
+                                             d.MenuItem2.PerformClick()
+                                             Assert.Contains("You must choose a city", Ui.Shown.Last())
+                                             d.MenuItem1.PerformClick()
+                                         End Sub)
+                   Finally
+                       File.Move(cities & ".away", cities)
+                   End Try
                    ChooseLocation(f, Sub(d)
                                          d.chkCityCode.Checked = True
                                          d.txtCityName.Text = "Nowhere"
@@ -86,15 +99,15 @@ Public Class WeatherTests
                        ChooseLocation(f, Sub(d)
                                              d.TabControl1.SelectedTab = d.TabPage2
                                              d.cmbRegion.SelectedItem = "North America"
-                                             Assert.Equal({"Select A Country", "United States", "Canada"}, Items(d.cmbCountry))
-                                             d.cmbCountry.SelectedIndex = 2
-                                             Assert.Equal({"Select A City", "Toronto", "Vancouver", "Montreal"}, Items(d.cmbCity))
-                                             d.cmbCity.SelectedIndex = 3
+                                             Assert.Equal({"United States", "Canada"}, Items(d.cmbCountry))
+                                             Assert.Equal("New York", d.cmbCity.Text)
+                                             d.cmbCountry.SelectedIndex = 1
+                                             Assert.Equal({"Toronto", "Vancouver", "Montreal"}, Items(d.cmbCity))
                                              d.MenuItem2.PerformClick()
                                          End Sub)
                        Assert.Single(Ui.Shown)
-                       Assert.Equal("MONTREAL", f.txtWeatherLocation.Text)
-                       Assert.Equal("NAM|CA|CA003|MONTREAL", f.txtWeatherLocationCode.Text)
+                       Assert.Equal("TORONTO", f.txtWeatherLocation.Text)
+                       Assert.Equal("NAM|CA|CA001|TORONTO", f.txtWeatherLocationCode.Text)
                    End Sub)
         Finally
             WebRequest.DefaultWebProxy = direct
