@@ -148,6 +148,12 @@ Public Class APLauncher
             ' failed.
             Q = Q And i.saveToRegistry
         Next
+        ' The keys of icons removed since loading are deleted, as New counts every App key it finds.
+        Dim n As Integer = icons.Count
+        Do While RegKeyValueExists(m_keypath & "\" & "App" & n.ToString, "Name")
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(m_keypath & "\" & "App" & n.ToString)
+            n += 1
+        Loop
         Return Q
     End Function
 

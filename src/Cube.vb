@@ -57,7 +57,8 @@ Public Class Cube
         Else
             AppRegKey = New regKey("Software\HTC\Biotouch\Biotouch", "App" & cubeIndex.ToString.Trim, cubetype.ToString & " \Windows\CustAPLauncher" & (cubeIndex - 3).ToString & ".exe", False, "", "This is an unknown setting value.", TypeCode.String, TriState.UseDefault, "")
             'evaluate to see if the registry key points at our own reg key, the old APLauncher Reg key, or a custom executble
-            Dim AppRegKeyPath As String() = Split(AppRegKey.currentValue, " ")
+            ' Only the first space splits, so a path with spaces stays whole.
+            Dim AppRegKeyPath As String() = Split(AppRegKey.currentValue, " ", 2)
 
             If AppRegKeyPath.GetUpperBound(0) < 1 Then
                 errorHandler(True, "Invalid Registry Key to define APLauncher Cube at " & AppRegKey.KeyName & "\" & AppRegKey.valueName, "", 5, Nothing)

@@ -108,6 +108,7 @@ Public Class frmLayout
         If currentIcon IsNot Nothing Then
             DisplayBuffer.DrawRectangle(activeIconPen, currentIcon.iconRectangle)
         End If
+        activeIconPen.Dispose()
         DisplayBuffer.Dispose()
         pbLayout.Refresh()
     End Sub
@@ -125,8 +126,8 @@ Public Class frmLayout
         If disableGUIEvents Then Exit Sub
         If disableComboEvents Then Exit Sub
 
-        ' Only one icon is added or removed per change event. currentNumberOfIcons then follows
-        ' the counter.
+        ' Icons are added or removed until the list holds the counter's number, however far it
+        ' moved. currentNumberOfIcons then follows the counter.
         Dim newNumberOfIcons As Integer = nudNumberOfIcons.Value
 
         If newNumberOfIcons = currentNumberOfIcons Then
@@ -134,13 +135,19 @@ Public Class frmLayout
         End If
 
         If newNumberOfIcons > currentNumberOfIcons Then
-            m_editingCube.AL.addIcon()
+            For i As Integer = currentNumberOfIcons + 1 To newNumberOfIcons
+                m_editingCube.AL.addIcon()
+            Next
             buildBaseBitmap()
             refreshDisplayBitmap()
         End If
 
         If newNumberOfIcons < currentNumberOfIcons Then
-            m_editingCube.AL.removeLastIcon()
+            For i As Integer = newNumberOfIcons + 1 To currentNumberOfIcons
+                m_editingCube.AL.removeLastIcon()
+            Next
+            ' A removed icon is no longer selected, so no outline or field edit reaches it.
+            If Not m_editingCube.AL.icons.Contains(currentIcon) Then currentIcon = Nothing
             buildBaseBitmap()
             refreshDisplayBitmap()
         End If
@@ -188,7 +195,7 @@ Public Class frmLayout
     End Sub
 
     Private Sub nudXPos_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudXPos.ValueChanged
-        If updatingIconValues Then Exit Sub
+        If updatingIconValues Or currentIcon Is Nothing Then Exit Sub
 
         currentIcon.xPos.currentValue = nudXPos.Value
         buildBaseBitmap()
@@ -197,7 +204,7 @@ Public Class frmLayout
     End Sub
 
     Private Sub nudYPos_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudYPos.ValueChanged
-        If updatingIconValues Then Exit Sub
+        If updatingIconValues Or currentIcon Is Nothing Then Exit Sub
 
         currentIcon.yPos.currentValue = nudYPos.Value
         buildBaseBitmap()
@@ -206,7 +213,7 @@ Public Class frmLayout
     End Sub
 
     Private Sub nudWidth_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudWidth.ValueChanged
-        If updatingIconValues Then Exit Sub
+        If updatingIconValues Or currentIcon Is Nothing Then Exit Sub
 
         currentIcon.Width.currentValue = nudWidth.Value
         buildBaseBitmap()
@@ -215,7 +222,7 @@ Public Class frmLayout
     End Sub
 
     Private Sub nudHeight_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudHeight.ValueChanged
-        If updatingIconValues Then Exit Sub
+        If updatingIconValues Or currentIcon Is Nothing Then Exit Sub
 
         currentIcon.Height.currentValue = nudHeight.Value
         buildBaseBitmap()
@@ -310,6 +317,8 @@ Public Class frmLayout
         If chosenLayout.NumberOfIcons > 0 Then
             changeCurrentIcon(0)
         Else
+            ' The icons are gone, so none stays selected.
+            currentIcon = Nothing
             refreshDisplayBitmap()
         End If
 
