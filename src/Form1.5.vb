@@ -112,30 +112,36 @@ Partial Public Class Form1
 
         writeToLog("=== EXIT DISPLAY REGISTRY ENTRIES ===")
     End Sub
-    Private Function commitRegistryEntries(ByVal errInfo) As Boolean
+    Private Function commitRegistryEntries(ByRef errInfo) As Boolean
         Cursor.Current = Cursors.WaitCursor
 
         writeToLog("===SUB COMMIT REGISTRY ENTRIES===")
         '###################################################################################################
         Dim cb As Cube
-        ' MHicons(0) to MHicons(2) are indexed directly, so MHicons must hold at least three
-        ' icons.
-        Dim ic As IconInfo = MySettings.MHicons(0)
+        Dim ic As IconInfo
+        ' MHicons(0) to MHicons(2) are indexed directly. A device with no media hub icons, which
+        ' the display code allows, has no paths to check.
+        If MySettings.MHicons.Count > 0 Then
+            ic = MySettings.MHicons(0)
 
-        'Media Hub music player: set first icon path empty : invalid
-        If cmbApp1.SelectedIndex > 0 And ic.Path.currentValue.ToString.Trim = "" Then
-            MessageBox.Show("Error : " & ic.Name.currentValue.ToString & " Path is blank.")
-            Exit Function
-        Else
-            ic = MySettings.MHicons(1)
-            If ic.Path.currentValue.ToString.Trim = "" Then
+            'Media Hub music player: set first icon path empty : invalid
+            If cmbApp1.SelectedIndex > 0 And ic.Path.currentValue.ToString.Trim = "" Then
                 MessageBox.Show("Error : " & ic.Name.currentValue.ToString & " Path is blank.")
+                Cursor.Current = Cursors.Default
                 Exit Function
             Else
-                ic = MySettings.MHicons(2)
+                ic = MySettings.MHicons(1)
                 If ic.Path.currentValue.ToString.Trim = "" Then
                     MessageBox.Show("Error : " & ic.Name.currentValue.ToString & " Path is blank.")
+                    Cursor.Current = Cursors.Default
                     Exit Function
+                Else
+                    ic = MySettings.MHicons(2)
+                    If ic.Path.currentValue.ToString.Trim = "" Then
+                        MessageBox.Show("Error : " & ic.Name.currentValue.ToString & " Path is blank.")
+                        Cursor.Current = Cursors.Default
+                        Exit Function
+                    End If
                 End If
             End If
         End If
@@ -143,21 +149,27 @@ Partial Public Class Form1
         'Media Hub
         Dim MHMVariable As Integer
         Dim Saved As Boolean
+        ' Each part that fails clears this, so the settings are reported saved only when all were.
+        commitRegistryEntries = True
 
         Try 'to save the media hub mini settings
-            Saved = False
+            Saved = True
             For Each ic In MySettings.MHicons
                 ' And does not short-circuit, so saveToRegistry runs for every media hub icon.
                 Saved = Saved And ic.saveToRegistry
             Next
+            If Not Saved Then commitRegistryEntries = False
             MySettings.MHMSettingsType.writeToDisk(cmbApp1.SelectedIndex)
 
+            ' Any music player (1 or 2) gives type 1; none gives 0.
+            MHMVariable = cmbApp1.SelectedIndex
             If MHMVariable > 1 Then
                 MHMVariable = 1
             End If
             MySettings.MHMType.writeToDisk(MHMVariable)
         Catch ex As Exception
             MessageBox.Show("Could not save MediaHub settings! " & vbCrLf & ex.Message)
+            commitRegistryEntries = False
         End Try
 
         'Media Hub: check that a music player is selected (RHS icons)
@@ -178,10 +190,12 @@ Partial Public Class Form1
                 Saved = SaveTextToFile(linkpath, "\Windows\VJTarget.lnk", "", False)
                 If Saved = False Then
                     MessageBox.Show("Error - couldnt save shortcut file for music player")
+                    commitRegistryEntries = False
                 End If
             End If
         Catch ex As Exception
             MessageBox.Show("Error - Could not save shortcut file for music player" & vbCrLf & ex.Message)
+            commitRegistryEntries = False
         End Try
 
         'MSN Weather
@@ -198,6 +212,7 @@ Partial Public Class Form1
             End If
         Catch ex As Exception
             MessageBox.Show("Could not save weather settings - is HTC Homeplug installed? " & vbCrLf & ex.Message)
+            commitRegistryEntries = False
         End Try
         'QuickDial
         Try
@@ -206,26 +221,32 @@ Partial Public Class Form1
             Next
         Catch ex As Exception
             MessageBox.Show("Could not save QuickDial settings! " & vbCrLf & ex.Message)
+            commitRegistryEntries = False
         End Try
         'save cube settings
         Try
             ' Saved starts at True and is ANDed with each result, so one failing cube makes the
-            ' logged result False. And does not short-circuit, so commit still runs on every cube
+            ' result False. And does not short-circuit, so commit still runs on every cube
             ' after a failure.
             Saved = True
             For Each cb In MySettings.Cubes
                 Saved = Saved And cb.commit
             Next
             writeToLog("commitRegistryEntries : Save AP Launcher Settings : Combined ANDed result : " & Saved.ToString)
+            If Not Saved Then commitRegistryEntries = False
         Catch ex As Exception
             MessageBox.Show("Could not save APLaunchers settings to registry! " & vbCrLf & ex.ToString)
+            commitRegistryEntries = False
         End Try
 
         Cursor.Current = Cursors.Default
-        displayMessage("Your settings have been saved to your device." & vbCrLf & vbCrLf & "Some changes, such as startup settings, may require you to reset your device")
+        If commitRegistryEntries Then
+            displayMessage("Your settings have been saved to your device." & vbCrLf & vbCrLf & "Some changes, such as startup settings, may require you to reset your device")
+        Else
+            errInfo = "Some of your settings could not be saved to your device."
+        End If
         killBiotouchProcesses()
         writeToLog("=== EXIT COMMIT REGISTRY ENTRIES ===")
-        commitRegistryEntries = True
     End Function
     Private Sub btnCommitAdvanced_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCommitAdvanced.Click
         writeToLog("SAVING ADVANCED SETTINGS")
@@ -483,11 +504,11 @@ done:
         End If
         Dim launchFrm As frmLayout = New frmLayout(currentALcube)
         If launchFrm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            launchFrm.Dispose()
             ' The face is rebuilt so the picture reflects the new layout.
             buildCubeFaceC()
             updateAPLauncherGUI()
         End If
+        launchFrm.Dispose()
     End Sub
 
 End Class
