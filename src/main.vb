@@ -278,7 +278,7 @@ Module main
     ''' </summary>
     Public Function SaveTextToFile(ByVal strData As String, _
                 ByVal FullPath As String, _
-       Optional ByVal ErrInfo As String = "", Optional ByVal DoAppend As Boolean = False) _
+       Optional ByRef ErrInfo As String = "", Optional ByVal DoAppend As Boolean = False) _
                                                                       As Boolean
         Dim bAns As Boolean = False
         Dim objReader As System.IO.StreamWriter
@@ -307,6 +307,7 @@ Module main
             objReader.Close()
             Return strContents
         Catch Ex As Exception
+            If objReader IsNot Nothing Then objReader.Close()
             ErrInfo = Ex.Message
             Return ""
         End Try
@@ -374,6 +375,9 @@ Module main
                     writeToLog("Re-applied R/S attributes")
                     errorHandler(True, "A file, MediaHubMini.exe, has been upgraded to work with this program.  The old file has been saved as \Windows\MediaHubMini.old")
                 Else
+                    ' Nothing replaces the exe, so the original is put back as it was.
+                    currentExe.MoveTo("\windows\MediaHubMini.exe")
+                    currentExe.Attributes = IO.FileAttributes.ReadOnly Or IO.FileAttributes.System
                     errorHandler(True, "Error - couldn't find MediaHubMini.ptc")
                 End If
             Catch ex As Exception
@@ -482,40 +486,44 @@ Module main
 
 
         'create the reg keys!
-        While r.Read()
-            r.MoveToElement()
-            Select Case r.Name()
-                Case "characteristic"
-                    ' Each "characteristic" element sets the key path used by the "parm" elements
-                    ' that follow it.
-                    tmpString = ""
-                    tmpString = r.GetAttribute("type")
-                Case "parm"
-                    Dim parm As String = ""
-                    Dim value As String = ""
-                    Dim datatype As String = ""
-                    parm = r.GetAttribute("name")
-                    datatype = r.GetAttribute("datatype")
-                    If datatype <> "binary" Then
-                        value = r.GetAttribute("value")
-                    Else
-                        r.MoveToAttribute("value")
-                        savedBinary = New Byte(100) {}
-                        ' The Base64 text of the value attribute is decoded into the buffer, at
-                        ' most 50 bytes.
-                        lenDecoded = r.ReadContentAsBase64(savedBinary, 0, 50)
-                        ' The array is trimmed to the decoded length, for example "AQID" decodes
-                        ' to 3 bytes and leaves a 3-element array.
-                        ReDim Preserve savedBinary(lenDecoded - 1)
-                    End If
-                    ' Only HKLM paths are written. The "HKLM\" prefix is removed because
-                    ' createRegKey already starts at LocalMachine.
-                    If tmpString.StartsWith("HKLM") Then
-                        Dim result As Boolean = createRegKey(Replace(tmpString, "HKLM\", ""), parm, value, datatype, savedBinary)
-                    End If
-            End Select
-        End While
-        r.Close()
+        Try
+            While r.Read()
+                r.MoveToElement()
+                Select Case r.Name()
+                    Case "characteristic"
+                        ' Each "characteristic" element sets the key path used by the "parm" elements
+                        ' that follow it.
+                        tmpString = ""
+                        tmpString = r.GetAttribute("type")
+                    Case "parm"
+                        Dim parm As String = ""
+                        Dim value As String = ""
+                        Dim datatype As String = ""
+                        parm = r.GetAttribute("name")
+                        datatype = r.GetAttribute("datatype")
+                        If datatype <> "binary" Then
+                            value = r.GetAttribute("value")
+                        Else
+                            r.MoveToAttribute("value")
+                            savedBinary = New Byte(r.Value.Length) {}
+                            ' The Base64 text of the value attribute is decoded into the buffer, which
+                            ' is longer than the text and so holds the whole value.
+                            lenDecoded = r.ReadContentAsBase64(savedBinary, 0, savedBinary.Length)
+                            ' The array is trimmed to the decoded length, for example "AQID" decodes
+                            ' to 3 bytes and leaves a 3-element array.
+                            ReDim Preserve savedBinary(lenDecoded - 1)
+                        End If
+                        ' Only HKLM paths are written. The "HKLM\" prefix is removed because
+                        ' createRegKey already starts at LocalMachine.
+                        If tmpString.StartsWith("HKLM") Then
+                            Dim result As Boolean = createRegKey(Replace(tmpString, "HKLM\", ""), parm, value, datatype, savedBinary)
+                        End If
+                End Select
+            End While
+        Finally
+            ' The file is closed even when a malformed entry or a registry write throws.
+            r.Close()
+        End Try
         Return True
     End Function
 
@@ -533,12 +541,15 @@ Module main
             Case Microsoft.Win32.RegistryValueKind.DWord
                 key.SetValue(txtValueName, CInt(value), RegType)
             Case Microsoft.Win32.RegistryValueKind.QWord
-                key.SetValue(txtValueName, CInt(value), RegType)
+                key.SetValue(txtValueName, CLng(value), RegType)
+            Case Microsoft.Win32.RegistryValueKind.MultiString
+                key.SetValue(txtValueName, New String() {value.ToString}, RegType)
             Case Microsoft.Win32.RegistryValueKind.String
                 key.SetValue(txtValueName, value.ToString, RegType)
             Case Else
                 key.SetValue(txtValueName, value.ToString, RegType)
         End Select
+        key.Close()
         Return True
     End Function
 
@@ -572,12 +583,14 @@ Module main
         thekey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(subkey, False)
         If thekey Is Nothing Then
             Try
-                Microsoft.Win32.Registry.LocalMachine.CreateSubKey(subkey)
+                Microsoft.Win32.Registry.LocalMachine.CreateSubKey(subkey).Close()
+                Return True
             Catch ex As Exception
                 errorHandler(True, "Could not create registry key " & subkey & "!")
                 Return False
             End Try
         Else
+            thekey.Close()
             Return True
         End If
     End Function
@@ -604,6 +617,8 @@ Module main
         Catch ex As Exception
             errorHandler(True, "Exception finding reg key value: " & subkey & "\" & Name & " : " & vbCrLf & vbCrLf & ex.Message)
             Return False
+        Finally
+            theKey.Close()
         End Try
     End Function
 
