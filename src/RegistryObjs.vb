@@ -177,7 +177,9 @@ Public Class regKey
         ' Opened read-only here, so checking does not create the key, unlike reading or writing a
         ' value.
         theKey = Registry.LocalMachine.OpenSubKey(m_keyName, False)
-        Return Not theKey Is Nothing
+        If theKey Is Nothing Then Return False
+        theKey.Close()
+        Return True
     End Function
     Public Property LongDescription() As String
         Get
@@ -340,6 +342,7 @@ Public Class regKey
                 ' key in place.
                 theKey = Registry.LocalMachine.CreateSubKey(m_keyName)
                 resultValue = theKey.GetValue(m_valueName, m_defaultValue)
+                theKey.Close()
             Else
                 resultValue = m_holdingValue
             End If
@@ -393,9 +396,9 @@ Public Class regKey
             toWrite = m_holdingValue
         End If
 
+        Dim theKey As RegistryKey = Nothing
         Try
             Dim x As Boolean = verifyRegKey(m_keyName)
-            Dim theKey As RegistryKey
             theKey = Registry.LocalMachine.CreateSubKey(m_keyName)
             Dim newValue As Object = Nothing
             ' TriState.False writes only the file name; the folder comes from the default prefix
@@ -416,6 +419,8 @@ Public Class regKey
         Catch ex As Exception
             ' Failures are raised with the key and value name rather than returned as False.
             Throw New Exception("Cannot save registry key " & m_keyName & "\" & m_valueName & vbNewLine & ex.Message)
+        Finally
+            If theKey IsNot Nothing Then theKey.Close()
         End Try
 
     End Function

@@ -83,13 +83,13 @@ Public Class Settings
     ''' </summary>
     Public Function setRegistryValue(ByVal keyName As Object, ByVal valueName As Object, ByVal value As Object) As Boolean
         Dim Q As Boolean
-        Dim rk As Microsoft.Win32.RegistryKey
 
         Try
 
             Q = verifyRegKey(keyName)
-            rk = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(keyName, True)
-            rk.SetValue(valueName, value)
+            Using rk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(keyName, True)
+                rk.SetValue(valueName, value)
+            End Using
             Return True
         Catch ex As Exception
             Return False
@@ -120,13 +120,13 @@ Public Class Settings
         verAL = New regKey("Software\HTC\Biotouch", "APLauncher", "0", False, "", "", TypeCode.String, TriState.UseDefault, "")
 
 
-        ' "0" is the default each key gets when its value is missing. The fallback AL and MHM
-        ' versions match the Vogue cases below, so detection carries on as Vogue.
+        ' "0" is the default each key gets when its value is missing. Only a missing version takes
+        ' its fallback; the fallback AL and MHM versions match the Vogue cases below.
         If verBT.currentValue = "0" Or verMHM.currentValue = "0" Or verAL.currentValue = "0" Then
             errorHandler(True, "Couldn't find the version information needed to detect your device type.  Is TouchFLO correctly installed?  Are you using the original HTC software provided with your device?", "BT: " & verBT.currentValue & "  AL: " & verAL.currentValue & "  MHM: " & verMHM.currentValue, 5, Nothing)
-            verBT.currentValue = "2.0.28554"
-            verAL.currentValue = "2.0.28498"
-            verMHM.currentValue = "2.0.28554"
+            If verBT.currentValue = "0" Then verBT.currentValue = "2.0.28554"
+            If verAL.currentValue = "0" Then verAL.currentValue = "2.0.28498"
+            If verMHM.currentValue = "0" Then verMHM.currentValue = "2.0.28554"
         End If
 
         'Sort out the APLauncher versions
