@@ -33,6 +33,8 @@ Public Class BrnReader
             errorInfo = "File not found: " & fileName
             Return False
         End If
+        ' A bitmap left from an earlier call must not pass for this file when it fails to load.
+        m_bitmap = Nothing
 
         ' The format is chosen by how the name ends, ignoring case; the dot is not checked.
         If fileName.ToUpper.EndsWith("BRN") Then
@@ -139,6 +141,7 @@ Public Class BrnReader
 
         ' Close off GDIPlus data - no longer needed
         bmpConvertedBitmap.UnlockBits(bmpImageData)
+        bmpConvertedBitmap.Dispose()
 
         ' Each row holds little-endian RGB565 pixels, padded to a multiple of 4 bytes.
         Dim rowBytes As Integer = ((bmpWidth * 2 + 3) \ 4) * 4
@@ -177,15 +180,24 @@ Public Class BrnReader
 
 
         ' Open and slurp the data
-        Dim stmReader As FileStream = New FileStream(fileName, FileMode.Open, FileAccess.Read)
-        Dim rdr As BinaryReader = New BinaryReader(stmReader)
+        Dim stmReader As FileStream = Nothing
+        Dim rdr As BinaryReader = Nothing
+        Try
+            stmReader = New FileStream(fileName, FileMode.Open, FileAccess.Read)
+            rdr = New BinaryReader(stmReader)
 
-        ' Get header accepted values
-        width = rdr.ReadInt32()
-        height = rdr.ReadInt32()
-        ' The planes field is read only to step past it; its value is not checked.
-        rdr.ReadInt16()
-        depth = rdr.ReadInt16()
+            ' Get header accepted values
+            width = rdr.ReadInt32()
+            height = rdr.ReadInt32()
+            ' The planes field is read only to step past it; its value is not checked.
+            rdr.ReadInt16()
+            depth = rdr.ReadInt16()
+        Catch ex As Exception
+            ' A missing file or one shorter than its header is reported, and the file closed.
+            If stmReader IsNot Nothing Then stmReader.Close()
+            errorInfo = "BRN file read exception - " & ex.Message
+            Return False
+        End Try
 
         If depth <> 16 Then
             errorInfo = "Bad depth: " & depth
@@ -666,8 +678,10 @@ Public Class BrnReader
                                     Return False
                                 End If
 
-                                bmpOutputFrame = cropBottomOffBitmap(bmpOutputFrame, _
+                                Dim rotatedFrame As Bitmap = bmpOutputFrame
+                                bmpOutputFrame = cropBottomOffBitmap(rotatedFrame, _
                                 100 - ((animFrame - 5) * 17), errInfo)
+                                rotatedFrame.Dispose()
                                 If bmpOutputFrame Is Nothing Then
                                     Return False
                                 End If
@@ -786,7 +800,7 @@ Public Class BrnReader
         graphic.DrawImage(bitmap1, 0, 0)
 
         ' Draw bitmap2 to the right side of bitmap1 on fullSlideImage
-        graphic.DrawImage(bitmap2, (bitmap1.Width + 1), 0)
+        graphic.DrawImage(bitmap2, bitmap1.Width, 0)
         graphic.Dispose()
 
         ' Create window (the return bitmap)
@@ -824,6 +838,7 @@ Public Class BrnReader
                 ' filename receives FileAsBitmap's error text here, not a path.
                 If Not FileAsBitmap(icon.IconPath.currentValue, filename, iconPNG) Then
                     errorInfo = "Couldn't load bitmap for icon " & icon.IconPath.currentValue & " : Error=" & filename
+                    graphic.Dispose()
                     Return False
 
                 End If
@@ -861,8 +876,8 @@ Public Class BrnReader
 
 
         mhIcon = CType(MySettings.MHicons(0), IconInfo)
-        ' On a load failure the reason from FileAsBitmap is left in fn, and errorInfo is not set.
-        If Not FileAsBitmap(mhIcon.IconPath.currentValue, fn, bitmap) Then
+        ' On a load failure the reason from FileAsBitmap is left in errorInfo.
+        If Not FileAsBitmap(mhIcon.IconPath.currentValue, errorInfo, bitmap) Then
             Return False
         End If
 
@@ -872,7 +887,7 @@ Public Class BrnReader
         bitmap.Dispose()
 
         mhIcon = CType(MySettings.MHicons(1), IconInfo)
-        If Not FileAsBitmap(mhIcon.IconPath.currentValue, fn, bitmap) Then
+        If Not FileAsBitmap(mhIcon.IconPath.currentValue, errorInfo, bitmap) Then
             Return False
         End If
 
@@ -880,7 +895,7 @@ Public Class BrnReader
         bitmap.Dispose()
 
         mhIcon = CType(MySettings.MHicons(2), IconInfo)
-        If Not FileAsBitmap(mhIcon.IconPath.currentValue, fn, bitmap) Then
+        If Not FileAsBitmap(mhIcon.IconPath.currentValue, errorInfo, bitmap) Then
 
             Return False
         End If
@@ -980,6 +995,7 @@ Public Class BrnReader
                  xstart, ystart, _
                  New Rectangle(cx, cy, x0, y0), _
                  GraphicsUnit.Pixel)
+                bmpPic.Dispose()
 
             End If
         Next
@@ -1040,10 +1056,13 @@ Public Class BrnReader
             destHeight = pic.Size.Height * scaleFactor
             writeToLog("DEST DIMENSIONS: " & destWidth & " x " & destHeight)
 
-            ' resizeBitmap replaces pic, through its ByRef argument, with the resized copy.
+            ' resizeBitmap replaces pic, through its ByRef argument, with the resized copy, and
+            ' the original photo is then released.
+            Dim originalPic As Bitmap = pic
             If Not resizeBitmap(pic, destWidth, destHeight, errInfo) Then
                 Return False
             End If
+            originalPic.Dispose()
 
         End If
         Return True
