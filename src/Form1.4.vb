@@ -138,7 +138,7 @@ Partial Public Class Form1
       fp.setIconMode(False)
       If fp.ShowDialog() = Windows.Forms.DialogResult.OK Then
         txtMHpath.Text = fp.selectedFilePath
-        If txtMHpath.Text.EndsWith("exe") = False Then
+        If txtMHpath.Text.ToLower.EndsWith("exe") = False Then
           MessageBox.Show("Warning - you have not selected an .exe file!")
         End If
         If txtMHpath.Text.Equals(txtOldValue) = False Then txtMHparams.Text = ""
@@ -350,7 +350,7 @@ Partial Public Class Form1
     Dim strError As String = ""
     strContents = ReadTextFileContents(strPath, strError)
     Dim indexOfDblQuote As Integer = strContents.IndexOf(""""c)
-    If indexOfDblQuote <> Nothing Then
+    If indexOfDblQuote <> -1 Then
       Dim strReturn As String = strContents.Substring((indexOfDblQuote + 1), (strContents.Length - (indexOfDblQuote + 2)))
       Return strReturn
     Else

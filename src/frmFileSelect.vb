@@ -35,6 +35,9 @@ Public Class frmFileSelect
     End Sub
     Public Sub setFilter(ByVal txtFilter As String)
         filter = txtFilter
+        ' The root was listed in New, before there was a filter, so it is listed again with this one.
+        TreeView1.Nodes(0).Nodes.Clear()
+        displayChildNodes(TreeView1.Nodes(0))
     End Sub
     Public Sub setIconMode(ByVal mode As Boolean)
         'if icon mode, show icon preview
@@ -82,7 +85,7 @@ Public Class frmFileSelect
         ' The filter holds extensions without dots, separated by "|", for example "exe|lnk".
         Dim allowedFiles() As Object = Split(filter, "|")
         For i As Integer = 0 To UBound(allowedFiles)
-            If TreeView1.SelectedNode.FullPath.ToString.EndsWith(allowedFiles(i)) Then
+            If TreeView1.SelectedNode.FullPath.ToString.EndsWith(allowedFiles(i), StringComparison.OrdinalIgnoreCase) Then
                 MenuItem2.Enabled = True
                 If pbIconPreview.Visible Then
                     loadIconPreview(stripExtraSlash(TreeView1.SelectedNode.FullPath.ToString))
@@ -144,7 +147,7 @@ Public Class frmFileSelect
                 If Not showItem Then
                     Dim allowedFiles() As Object = Split(filter, "|")
                     For i As Integer = 0 To UBound(allowedFiles)
-                        If Fi.Extension.Equals("." & allowedFiles(i)) Then
+                        If String.Equals(Fi.Extension, "." & allowedFiles(i), StringComparison.OrdinalIgnoreCase) Then
                             showItem = True
                         End If
                     Next
