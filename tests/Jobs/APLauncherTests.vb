@@ -69,4 +69,39 @@ Public Class APLauncherTests
                    Phone.AssertShows(f.pbCubeC0.Image, 165, 110, Phone.SmallIconColor)
                End Sub)
     End Sub
+
+    <Fact>
+    Sub TheIconCountFollowsTheCounterAndSaveDeletesRemovedIcons()
+        Ui.Run(Sub()
+                   Phone.Reset()
+                   Dim f As Form1 = Phone.Start()
+                   Ui.Click(f.pbCubeC0)
+                   Dim icons As ArrayList = CType(main.MySettings.Cubes(0), Cube).AL.icons
+                   Ui.OnDialog(Of frmLayout)(
+                       Sub(d)
+                           d.nudNumberOfIcons.Value = 5
+                           Assert.Equal(5, icons.Count)
+                           ' Taps on the 192x256 preview; the icon last in the list wins.
+                           Ui.Tap(d.pbLayout, 24, 72)
+                           Assert.Same(icons(4), Ui.FieldOf(d, "currentIcon"))
+                           d.nudNumberOfIcons.Value = 1
+                           Assert.Equal(1, icons.Count)
+                           Assert.Null(Ui.FieldOf(d, "currentIcon"))
+                           d.nudXPos.Value = 40
+
+                           Ui.Tap(d.pbLayout, 24, 24)
+                           Assert.Same(icons(0), Ui.FieldOf(d, "currentIcon"))
+                           Ui.Click(d.llNewLayout)
+                           d.cmbSelectedLayout.SelectedIndex = 0
+                           d.btnSetNewLayout.PerformClick()
+                           Assert.Null(Ui.FieldOf(d, "currentIcon"))
+                           d.nudWidth.Value = 30
+                           d.mnuSaveLayout.PerformClick()
+                       End Sub)
+                   Ui.Click(f.llLayout)
+                   f.mnuSave.PerformClick()
+               End Sub)
+        Assert.Null(Phone.GetValue("Software\HTC\Biotouch\CustAPLauncher0\App0", "Name"))
+        Assert.Null(Phone.GetValue("Software\HTC\Biotouch\CustAPLauncher0\App1", "Name"))
+    End Sub
 End Class

@@ -22,6 +22,7 @@ Public Class SaveTests
             Assert.Equal("Dialer", Phone.GetValue(Launcher, "Name"))
             Assert.Equal("Music", Phone.GetValue(Hub & "App1_1", "Name"))
             Assert.Equal(1, CInt(Phone.GetValue(Hub & "MediaType", "SettingsType")))
+            Assert.Equal(1, CInt(Phone.GetValue(Hub & "MediaType", "Type")))
             Dim player As String = CStr(Phone.GetValue(Hub & "App1_1", "Path"))
             Assert.EndsWith("wmplayer.exe", player)
             Assert.Equal((player.Length + 2) & "#""" & player & """", File.ReadAllText("/Windows/VJTarget.lnk"))
@@ -52,5 +53,18 @@ Public Class SaveTests
                    Assert.Equal("Phone", Phone.GetValue(Launcher, "Name"))
                    Assert.False(File.Exists("/Windows/VJTarget.lnk"))
                End Sub)
+    End Sub
+
+    <Fact>
+    Sub SaveWithNoMediaHubIconsSavesTheRest()
+        Ui.Run(Sub()
+                   Phone.Reset()
+                   Dim f As Form1 = Phone.Start()
+                   main.MySettings.MHicons.Clear()
+                   f.txtLAName.Text = "Dialer"
+                   f.mnuSave.PerformClick()
+                   Assert.Contains("Your settings have been saved to your device.", Ui.Shown.Single())
+               End Sub)
+        Assert.Equal("Dialer", Phone.GetValue(Launcher, "Name"))
     End Sub
 End Class

@@ -63,6 +63,14 @@ Public Class StartupTests
                    Dim patched As New FileInfo("/Windows/MediaHubMini.exe")
                    Assert.Equal(59568, patched.Length)
                    Assert.True(patched.IsReadOnly)
+                   Phone.Shutdown()
+
+                   Phone.Reset()
+                   File.WriteAllBytes("/Windows/MediaHubMini.exe", New Byte(51151) {})
+                   Diagnostics.Process.Start("ln", "/Windows/MediaHubMini.exe /Windows/mediahubmini.exe").WaitForExit()
+                   Phone.Start()
+                   Assert.Contains("couldn't find MediaHubMini.ptc", Ui.Shown.Last())
+                   Assert.Equal(51152, New FileInfo("/Windows/MediaHubMini.exe").Length)
                End Sub)
     End Sub
 End Class

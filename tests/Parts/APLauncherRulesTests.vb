@@ -26,4 +26,19 @@ Public Class APLauncherRulesTests
                    Assert.Equal(5, launcher.icons.Count)
                End Sub)
     End Sub
+
+    <Fact>
+    Sub AnAppPathWithSpacesNamesTheKeyOfTheIcons()
+        Ui.Run(Sub()
+                   Phone.Reset()
+                   Phone.SetValues("Software\HTC\Biotouch\Biotouch", "App3", "APLauncher \Program Files\My Apps\CustAP.exe")
+                   Phone.SetValues("Software\HTC\Biotouch\CustAP\App0", "Name", "Spaced")
+                   main.frmMain = New Form1
+                   main.MySettings = New Settings
+                   main.MySettings.configureRegKeysForDevice()
+                   Dim cube As Cube = CType(main.MySettings.Cubes(0), Cube)
+                   Assert.Equal("\Program Files\My Apps\CustAP.exe", cube.Executable)
+                   Assert.Equal("Spaced", CType(cube.AL.icons(0), IconInfo).Name.currentValue)
+               End Sub)
+    End Sub
 End Class

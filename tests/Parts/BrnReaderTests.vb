@@ -70,6 +70,10 @@ Public Class BrnReaderTests
                    Phone.AssertShows(face, 5, 5, Phone.QDColor)
                    Phone.AssertShows(face, 10 + 36, 11 + 38, Phone.AnnaColor)
                    Phone.AssertShows(face, 84 + 36, 88 + 38, Phone.QDColor)
+                   File.Move("/Windows/qd_bkgd.brn", "/Windows/Blueqd_bkgd.brn")
+                   main.MySettings.ColorSkinPrefix = "Blue"
+                   Assert.True(main.MyBrnReader.AssembleQDialBitmap(face, err), err)
+                   Phone.AssertShows(face, 5, 5, Phone.QDColor)
 
                    Assert.True(main.MyBrnReader.AssembleMHMBitmap(face, err), err)
                    Phone.AssertShows(face, 5, 104, Phone.MHColors(0))
