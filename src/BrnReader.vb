@@ -872,7 +872,6 @@ Public Class BrnReader
         Dim graphic As Graphics = Graphics.FromImage(outputBitmap)
         Dim mhIcon As IconInfo = Nothing
 
-        Dim fn As String = ""
 
 
         mhIcon = CType(MySettings.MHicons(0), IconInfo)
