@@ -22,6 +22,10 @@ Public Class AnimationTests
                    Next
                    Assert.Equal("True", Phone.GetValue("Software\ValraVan\TouchSettings", "EnableCustomAnims"))
                    Assert.True(f.btnDeactiveCubeAnim.Enabled)
+                   Phone.Shutdown()
+                   f = Phone.Start()
+                   Assert.True(f.btnDeactiveCubeAnim.Enabled)
+                   Ui.Click(f.pbCubeAnimPreview)
 
                    f.btnDeactiveCubeAnim.PerformClick()
                    Assert.Contains("Custom animations have been disabled.", Ui.Shown.Last())
@@ -33,6 +37,9 @@ Public Class AnimationTests
 
                    f.btnBackupCubeFiles.PerformClick()
                    Assert.Contains("Not implemented", Ui.Shown.Last())
+                   Phone.Shutdown()
+                   f = Phone.Start()
+                   Assert.False(f.btnDeactiveCubeAnim.Enabled)
                End Sub)
     End Sub
 End Class
