@@ -16,7 +16,7 @@ Partial Public Class Form1
     ' formInitialised is set.
     If formInitialised = False And formBeingInitialised = False Then
       formBeingInitialised = True
-      spoolInfo("Starting Up... v2.25")
+      spoolInfo("Starting Up... v" & version)
 
       spoolInfo("Checking Executables")
       ' Each start-up step has its own Try. A failure is reported through errorHandler and the
@@ -121,7 +121,7 @@ Partial Public Class Form1
     InitializeComponent()
 
 
-    txtAbout.Text = "Touch Settings v2.25 by Jordan Q"
+    txtAbout.Text = "Touch Settings v" & version & " by Jordan Q"
     lblExpires.Text = "Beta expires " & byebye.ToShortDateString
 
     ' Add any initialization after the InitializeComponent() call.
