@@ -928,7 +928,6 @@ Public Class BrnReader
         Dim y0 = 76
         Dim xstart = 0
         Dim ystart = 0
-        Dim newContact As Contact = Nothing
         Dim bmpPic As Bitmap = Nothing
         Dim i As Integer
 

@@ -65,9 +65,6 @@ Public Class Cube
                 Exit Sub
             End If
 
-            Dim CubeTypeCodes() As Byte
-            CubeTypeCodes = {7, 1, 2, 3, 4, 5, 6, 7, 10, 200, 201, 202, 203, 25, 26, 27, 28, 29, 1}
-
 
             ' For example, "APLauncher \Windows\apaccess.exe" gives m_regkeyName "apaccess", so
             ' icons are read from Software\HTC\Biotouch\apaccess.

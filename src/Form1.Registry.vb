@@ -15,10 +15,8 @@ Partial Public Class Form1
 
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click 'Remove Quick Contact faces
-        Dim cubeName As String = ""
         Try
             Dim i As Integer
-            Dim actContact As Contact = Nothing
             If MsgBox("This will clear all the contact from your QuickDial screen, but not from your address book." & vbCrLf & vbCrLf & "Do you wish to continue?", MsgBoxStyle.YesNo, "Remove QuickDial Contact") = MsgBoxResult.Yes Then
                 ' QD must hold at least nine entries.
                 For i = 0 To 8
@@ -62,7 +60,6 @@ Partial Public Class Form1
 
     End Sub
     Private Sub displayRegistryEntries()
-        Dim cubeName As String = ""
         writeToLog("=== SUB DISPLAY REGISTRY ENTRIES ===")
         'Display settings in GUI
         'Display MSN weather settings

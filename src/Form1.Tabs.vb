@@ -424,7 +424,7 @@ Partial Public Class Form1
   ''' found.
   ''' </summary>
   Private Function FindControl(ByVal ControlName As String, ByVal CurrentControl As System.Windows.Forms.Control) As System.Windows.Forms.Control
-    Dim sctCurrent As New Control
+    Dim sctCurrent As Control
     For Each sctCurrent In CurrentControl.Controls
       If sctCurrent.Name = ControlName Then Return sctCurrent
 
@@ -511,12 +511,10 @@ Handles llThread.Click, llBeer.Click
   End Sub
 
   Private Sub displayCubeSides()
-    Dim strError As String = ""
     ' A face is rebuilt only when it is both enabled and dirty. A failed build disables that face,
     ' so it is not retried on later refreshes.
     If A0enabled = True And A0isDirty = True Then buildCubeFaceA()
     If B0enabled = True And B0isDirty = True Then buildCubeFaceB()
-    strError = ""
     If C0enabled = True And C0isDirty = True Then buildCubeFaceC()
     btnPreviewAnimation.Enabled = True
     btnWriteCubeAnim.Enabled = True
@@ -785,9 +783,7 @@ Handles llThread.Click, llBeer.Click
   End Sub
 
   Private Sub btnQDDeletecontact_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQDDeletecontact.Click
-    Dim strError As String = ""
     Try
-      Dim qdContact As Contact = Nothing
       If MsgBox("This will remove the contact from your QuickDial screen, but not from your address book." & vbNewLine & vbNewLine & "Do you wish to continue?", MsgBoxStyle.YesNo, "Remove QuickDial Contact") = MsgBoxResult.Yes Then
         ' Setting the slot to 0 removes it from QuickDial only. A0isDirty forces the QuickDial
         ' face to rebuild.

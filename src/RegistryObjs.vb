@@ -398,7 +398,7 @@ Public Class regKey
 
         Dim theKey As RegistryKey = Nothing
         Try
-            Dim x As Boolean = verifyRegKey(m_keyName)
+            verifyRegKey(m_keyName)
             theKey = Registry.LocalMachine.CreateSubKey(m_keyName)
             Dim newValue As Object = Nothing
             ' TriState.False writes only the file name; the folder comes from the default prefix

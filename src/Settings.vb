@@ -67,12 +67,11 @@ Public Class Settings
 
 
     Public Sub verifyRegKeys()
-        Dim Q As Boolean
 
         'I essentially create the registry keys (if necessary) every time the program runs.
         'This ensures they are in place if the user is installing the app for the fist time.
-        Q = verifyRegKey("Software\ValraVan")
-        Q = verifyRegKey("Software\ValraVan\TouchSettings")
+        verifyRegKey("Software\ValraVan")
+        verifyRegKey("Software\ValraVan\TouchSettings")
 
 
     End Sub
@@ -82,11 +81,9 @@ Public Class Settings
     ''' including a failed open, returns False.
     ''' </summary>
     Public Function setRegistryValue(ByVal keyName As Object, ByVal valueName As Object, ByVal value As Object) As Boolean
-        Dim Q As Boolean
-
         Try
 
-            Q = verifyRegKey(keyName)
+            verifyRegKey(keyName)
             Using rk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(keyName, True)
                 rk.SetValue(valueName, value)
             End Using

@@ -479,8 +479,6 @@ Public Class frmLocSelect
 
     'handle selection of a region
     Private Sub cmbRegion_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbRegion.SelectedIndexChanged
-        Dim b As Boolean
-
         'ignore start option
         If cmbRegion.SelectedIndex = 0 Then Exit Sub
 
@@ -494,13 +492,11 @@ Public Class frmLocSelect
         currentRegion = CType(regions(cmbRegion.SelectedIndex), region)
 
         'get countries
-        b = getCountries(currentRegion.code)
+        getCountries(currentRegion.code)
 
     End Sub
 
     Private Sub cmbCountry_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbCountry.SelectedIndexChanged
-        Dim b As Boolean
-
         ' The list holds only countries, so index 0 is the first of them; -1 is the cleared list.
         If cmbCountry.SelectedIndex < 0 Then Exit Sub
 
@@ -508,7 +504,7 @@ Public Class frmLocSelect
         currentCountry = CType(countries(cmbCountry.SelectedIndex), country)
 
         'get cities
-        b = getCities(currentCountry.code)
+        getCities(currentCountry.code)
 
     End Sub
 

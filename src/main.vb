@@ -78,7 +78,7 @@ Module main
             writeToLog("ERROR: " & txt)
             If displayError = True Then
                 Dim myDialog As New frmDisplayMessage(errorText, "An Error Occurred:", "Touch Settings")
-                Dim foo As DialogResult = myDialog.ShowDialog
+                myDialog.ShowDialog()
                 myDialog.Dispose()
                 ' Once the modal dialog closes, the main form is repainted so no leftover dialog
                 ' area stays on screen.
@@ -98,7 +98,7 @@ Module main
     Sub displayMessage(ByVal txtMessage As String, Optional ByVal txtheading As String = "Information:", Optional ByVal txtTitle As String = "Touch Settings")
         Try
             Dim myDialog As New frmDisplayMessage(txtMessage, txtheading, txtTitle)
-            Dim foo As DialogResult = myDialog.ShowDialog
+            myDialog.ShowDialog()
             myDialog.Dispose()
         Catch ex As Exception
         End Try
@@ -266,7 +266,7 @@ Module main
         End If
         Try
             Dim logfile As String = GetAppPath() & "log.txt"
-            Dim ok As Boolean = SaveTextToFile(Now.ToLongTimeString & "~:~ " & txtLogLine & vbCrLf, _
+            SaveTextToFile(Now.ToLongTimeString & "~:~ " & txtLogLine & vbCrLf, _
                         logfile, , True)
         Catch ex As Exception
             'do nothing; this is just an attempt to write to the log!
@@ -335,9 +335,8 @@ Module main
         If MHMexeNeedsPatch() Then
             writeToLog("MediaHubMini.exe needs patching; attempting to patch file...")
             Try
-                Dim killedOK As Boolean
                 ' The running program is stopped first so its exe can be renamed and replaced.
-                killedOK = killProcessIfRunning("MediaHubMini.exe")
+                killProcessIfRunning("MediaHubMini.exe")
                 sleepFor(10000)
 
                 ' MoveTo fails if the target name already exists, so any earlier backup is removed
@@ -516,7 +515,7 @@ Module main
                         ' Only HKLM paths are written. The "HKLM\" prefix is removed because
                         ' createRegKey already starts at LocalMachine.
                         If tmpString.StartsWith("HKLM") Then
-                            Dim result As Boolean = createRegKey(Replace(tmpString, "HKLM\", ""), parm, value, datatype, savedBinary)
+                            createRegKey(Replace(tmpString, "HKLM\", ""), parm, value, datatype, savedBinary)
                         End If
                 End Select
             End While
