@@ -140,13 +140,13 @@ Public Class APLauncher
 
     Public Function commit() As Boolean
         Dim i As IconInfo
-        Dim Q As Boolean = True
+        Dim saved As Boolean = True
 
 
         For Each i In icons
             ' And keeps saving every icon after a failure. The result is False if any single save
             ' failed.
-            Q = Q And i.saveToRegistry
+            saved = saved And i.saveToRegistry
         Next
         ' The keys of icons removed since loading are deleted, as New counts every App key it finds.
         Dim n As Integer = icons.Count
@@ -154,7 +154,7 @@ Public Class APLauncher
             Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(m_keypath & "\" & "App" & n.ToString)
             n += 1
         Loop
-        Return Q
+        Return saved
     End Function
 
     ''' <summary>

@@ -17,13 +17,13 @@ Public Class Cube
     ''' Needs both AL and AppRegKey to be set.
     ''' </summary>
     Public Function commit() As Boolean
-        Dim Q As Boolean = True
+        Dim saved As Boolean = True
 
-        Q = AL.commit
+        saved = AL.commit
         ' And, not AndAlso, so the App value is still written when the icons fail. The result is
         ' False if either step fails.
-        Q = Q And AppRegKey.writeToDisk
-        Return Q
+        saved = saved And AppRegKey.writeToDisk
+        Return saved
     End Function
 
     ''' <summary>

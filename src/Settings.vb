@@ -103,7 +103,7 @@ Public Class Settings
     ''' </summary>
     Public Sub configureRegKeysForDevice()
         'This connects the reg keys to the right values in the register
-        Dim Q As Boolean = True 'assume reg keyvalue not found
+        Dim dummyKey As Boolean = True 'assume reg keyvalue not found
         Dim thisAppRegKey As String
         Dim i As Integer
         Dim valueMHM, valueAL As String
@@ -255,20 +255,20 @@ Public Class Settings
 
         tempregkey = "Software\HTC\HTCHome\Weather\Settings"
         ' If Celsius is missing, the error is reported but the weather keys are still created,
-        ' flagged with Q = True.
+        ' flagged with dummyKey = True.
         If RegKeyValueExists(tempregkey, "Celsius") = True Then
             writeToLog("WEATHER - Found reg values at " & tempregkey)
-            Q = False
+            dummyKey = False
         Else
             errorHandler(True, "Couldn't find your weather settings", "Looking in " & tempregkey, 5, Nothing)
             'assume it's there anyway.
-            Q = True
+            dummyKey = True
         End If
-        WAutoDownload = New regKey(tempregkey, "AutoDownload", 1, Q, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
-        WRoamDownload = New regKey(tempregkey, "RoamDownload", 0, Q, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
-        WCelsius = New regKey(tempregkey, "Celsius", "1", Q, "", "This is an unknown setting value.", TypeCode.Int32, TriState.UseDefault, "")
-        WLocation = New regKey(tempregkey, "Location", "London, UK", Q, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
-        WLocationCode = New regKey(tempregkey, "LocationCode", "EUR|UK|UK001|LONDON", Q, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
+        WAutoDownload = New regKey(tempregkey, "AutoDownload", 1, dummyKey, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
+        WRoamDownload = New regKey(tempregkey, "RoamDownload", 0, dummyKey, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
+        WCelsius = New regKey(tempregkey, "Celsius", "1", dummyKey, "", "This is an unknown setting value.", TypeCode.Int32, TriState.UseDefault, "")
+        WLocation = New regKey(tempregkey, "Location", "London, UK", dummyKey, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
+        WLocationCode = New regKey(tempregkey, "LocationCode", "EUR|UK|UK001|LONDON", dummyKey, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
 
         'QUICKDIAL Apps
         '3 Reg Key Formats:
@@ -287,13 +287,13 @@ Public Class Settings
             writeToLog("QUICKDIAL - Chose Newer Reg Key Format (\S\H\C\X\OID)")
             'we verify it is present in any case        
             If RegKeyValueExists("Software\HTC\Contacts\0", "OID") Then
-                Q = False
+                dummyKey = False
             Else
                 errorHandler(True, "Couldn't find your settings for the QuickDial screen.", "", 5, Nothing)
-                Q = True
+                dummyKey = True
             End If
             For i = 0 To 8
-                QD(i) = New regKey("Software\HTC\Contacts\" & i.ToString.Trim, "OID", 0, Q, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
+                QD(i) = New regKey("Software\HTC\Contacts\" & i.ToString.Trim, "OID", 0, dummyKey, "", "This is an unknown setting value.", TypeCode.Object, TriState.UseDefault, "")
             Next
         End If
 
@@ -317,13 +317,13 @@ Public Class Settings
             BTextendedAnims = False
             If RegKeyValueExists("Software\HTC\BioTouch\BioTouch", "Path18") Then
                 writeToLog("Biotouch - Chose Short Animations")
-                Q = False
+                dummyKey = False
             Else
                 errorHandler(True, "Couldn't find your animation file settings in the registry - assuming short animations.", "", 5, Nothing)
-                Q = True
+                dummyKey = True
             End If
             For i = 1 To 18
-                BTAnimPath(i) = New regKey(thisAppRegKey, "Path" & i.ToString.Trim, "", Q, "Animation File Path Number " & i.ToString, "The full path and filename of the animation file, number " & i.ToString & " in the sequence.", TypeCode.String, ALStoresFullPath, TSALIconPrefix.currentValue)
+                BTAnimPath(i) = New regKey(thisAppRegKey, "Path" & i.ToString.Trim, "", dummyKey, "Animation File Path Number " & i.ToString, "The full path and filename of the animation file, number " & i.ToString & " in the sequence.", TypeCode.String, ALStoresFullPath, TSALIconPrefix.currentValue)
             Next
 
         End If
