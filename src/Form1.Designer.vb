@@ -34,7 +34,7 @@ Partial Class Form1
     Friend WithEvents lblDevice As System.Windows.Forms.Label
     Friend WithEvents Label35 As System.Windows.Forms.Label
     Friend WithEvents btnDeactiveCubeAnim As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnQDClearcontacts As System.Windows.Forms.Button
     Friend WithEvents Label37 As System.Windows.Forms.Label
     Friend WithEvents Label36 As System.Windows.Forms.Label
     Friend WithEvents pbALicon As System.Windows.Forms.PictureBox

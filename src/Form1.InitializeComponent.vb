@@ -43,7 +43,7 @@ Partial Public Class Form1
         Me.pbCubeA0 = New System.Windows.Forms.PictureBox()
         Me.txtSpoolInfo = New System.Windows.Forms.TextBox()
         Me.tpQuickDial = New System.Windows.Forms.TabPage()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.btnQDClearcontacts = New System.Windows.Forms.Button()
         Me.btnQDviewcontact = New System.Windows.Forms.Button()
         Me.lblQDcontactmobiletelephonenumber = New System.Windows.Forms.Label()
         Me.Label33 = New System.Windows.Forms.Label()
@@ -383,7 +383,7 @@ Partial Public Class Form1
         '
         'tpQuickDial
         '
-        Me.tpQuickDial.Controls.Add(Me.Button1)
+        Me.tpQuickDial.Controls.Add(Me.btnQDClearcontacts)
         Me.tpQuickDial.Controls.Add(Me.btnQDviewcontact)
         Me.tpQuickDial.Controls.Add(Me.lblQDcontactmobiletelephonenumber)
         Me.tpQuickDial.Controls.Add(Me.Label33)
@@ -399,14 +399,14 @@ Partial Public Class Form1
         Me.tpQuickDial.Size = New System.Drawing.Size(232, 244)
         Me.tpQuickDial.Text = "QuickDial"
         '
-        'Button1
+        'btnQDClearcontacts
         '
-        Me.Button1.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.Button1.Location = New System.Drawing.Point(53, 216)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(137, 18)
-        Me.Button1.TabIndex = 21
-        Me.Button1.Text = "Clear QuickDial Contacts"
+        Me.btnQDClearcontacts.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.btnQDClearcontacts.Location = New System.Drawing.Point(53, 216)
+        Me.btnQDClearcontacts.Name = "btnQDClearcontacts"
+        Me.btnQDClearcontacts.Size = New System.Drawing.Size(137, 18)
+        Me.btnQDClearcontacts.TabIndex = 21
+        Me.btnQDClearcontacts.Text = "Clear QuickDial Contacts"
         '
         'btnQDviewcontact
         '

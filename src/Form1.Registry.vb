@@ -14,7 +14,7 @@ Partial Public Class Form1
     End Enum
 
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click 'Remove Quick Contact faces
+    Private Sub btnQDClearcontacts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQDClearcontacts.Click 'Remove Quick Contact faces
         Try
             Dim i As Integer
             If MsgBox("This will clear all the contact from your QuickDial screen, but not from your address book." & vbCrLf & vbCrLf & "Do you wish to continue?", MsgBoxStyle.YesNo, "Remove QuickDial Contact") = MsgBoxResult.Yes Then

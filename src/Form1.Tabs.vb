@@ -299,13 +299,13 @@ Partial Public Class Form1
       fp.Dispose()
     End Try
   End Sub
-  Private Sub MenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDiscard.Click
+  Private Sub mnuDiscard_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDiscard.Click
 
     writeToLog("APP_EXIT: Changes discarded by user.")
     Me.Close()
   End Sub
 
-  Private Sub MenuSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSave.Click
+  Private Sub mnuSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSave.Click
 
     Dim strError As String = ""
 

@@ -22,8 +22,8 @@ Partial Class frmFileSelect
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmFileSelect))
         Me.mainMenu1 = New System.Windows.Forms.MainMenu
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.mnuCancel = New System.Windows.Forms.MenuItem
+        Me.mnuUse = New System.Windows.Forms.MenuItem
         Me.ImageList1 = New System.Windows.Forms.ImageList
         Me.TreeView1 = New System.Windows.Forms.TreeView
         Me.lblPrompt = New System.Windows.Forms.Label
@@ -33,16 +33,16 @@ Partial Class frmFileSelect
         '
         'mainMenu1
         '
-        Me.mainMenu1.MenuItems.Add(Me.MenuItem1)
-        Me.mainMenu1.MenuItems.Add(Me.MenuItem2)
+        Me.mainMenu1.MenuItems.Add(Me.mnuCancel)
+        Me.mainMenu1.MenuItems.Add(Me.mnuUse)
         '
-        'MenuItem1
+        'mnuCancel
         '
-        Me.MenuItem1.Text = "Cancel"
+        Me.mnuCancel.Text = "Cancel"
         '
-        'MenuItem2
+        'mnuUse
         '
-        Me.MenuItem2.Text = "Use"
+        Me.mnuUse.Text = "Use"
         '
         'ImageList1
         '
@@ -105,8 +105,8 @@ Partial Class frmFileSelect
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
     Friend WithEvents lblPrompt As System.Windows.Forms.Label
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCancel As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuUse As System.Windows.Forms.MenuItem
     Friend WithEvents pbIconPreview As System.Windows.Forms.PictureBox
     Friend WithEvents lblIconPreview As System.Windows.Forms.Label
 End Class

@@ -80,13 +80,13 @@ Public Class frmFileSelect
         If filter = "" Then
             Return
         End If
-        MenuItem2.Enabled = False 'For file mode disable Use button until they select an appropriate file (exe or lnk in startMenu)
+        mnuUse.Enabled = False 'For file mode disable Use button until they select an appropriate file (exe or lnk in startMenu)
 
         ' The filter holds extensions without dots, separated by "|", for example "exe|lnk".
         Dim allowedFiles() As Object = Split(filter, "|")
         For i As Integer = 0 To UBound(allowedFiles)
             If TreeView1.SelectedNode.FullPath.ToString.EndsWith(allowedFiles(i), StringComparison.OrdinalIgnoreCase) Then
-                MenuItem2.Enabled = True
+                mnuUse.Enabled = True
                 If pbIconPreview.Visible Then
                     loadIconPreview(stripExtraSlash(TreeView1.SelectedNode.FullPath.ToString))
                 End If
@@ -176,12 +176,12 @@ Public Class frmFileSelect
         Return str
     End Function
     'Cancel
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+    Private Sub mnuCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCancel.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
     'Select
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+    Private Sub mnuUse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUse.Click
         chosenPath = stripExtraSlash(TreeView1.SelectedNode.FullPath.ToString)
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()

@@ -156,7 +156,7 @@ Public Class frmLayout
 
     End Sub
 
-    Private Sub MenuSaveLayout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveLayout.Click
+    Private Sub mnuSaveLayout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveLayout.Click
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub

@@ -21,8 +21,8 @@ Partial Class frmLocSelect
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmLocSelect))
         Me.mainMenu1 = New System.Windows.Forms.MainMenu
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.mnuCancel = New System.Windows.Forms.MenuItem
+        Me.mnuSave = New System.Windows.Forms.MenuItem
         Me.TabPage2 = New System.Windows.Forms.TabPage
         Me.pbPW = New System.Windows.Forms.PictureBox
         Me.lblCityCode = New System.Windows.Forms.Label
@@ -52,16 +52,16 @@ Partial Class frmLocSelect
         '
         'mainMenu1
         '
-        Me.mainMenu1.MenuItems.Add(Me.MenuItem1)
-        Me.mainMenu1.MenuItems.Add(Me.MenuItem2)
+        Me.mainMenu1.MenuItems.Add(Me.mnuCancel)
+        Me.mainMenu1.MenuItems.Add(Me.mnuSave)
         '
-        'MenuItem1
+        'mnuCancel
         '
-        Me.MenuItem1.Text = "Cancel"
+        Me.mnuCancel.Text = "Cancel"
         '
-        'MenuItem2
+        'mnuSave
         '
-        Me.MenuItem2.Text = "Save"
+        Me.mnuSave.Text = "Save"
         '
         'TabPage2
         '
@@ -277,8 +277,8 @@ Partial Class frmLocSelect
 
     End Sub
     Private mainMenu1 As System.Windows.Forms.MainMenu
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCancel As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSave As System.Windows.Forms.MenuItem
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
     Friend WithEvents pbPW As System.Windows.Forms.PictureBox
     Friend WithEvents lblCityCode As System.Windows.Forms.Label

@@ -518,7 +518,7 @@ Public Class frmLocSelect
     End Sub
 
     'save changes
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+    Private Sub mnuSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSave.Click
         If chkCityCode.Checked Then
             ' Trim rejects text made only of spaces. Both fields must be filled in, because
             ' selectedCode and selectedCity read them instead of currentCity.
@@ -540,7 +540,7 @@ Public Class frmLocSelect
     End Sub
 
     'cancel changes
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+    Private Sub mnuCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCancel.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub

@@ -141,7 +141,7 @@ Friend Module Ui
             node = node.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = name)
         Next
         d.TreeView1.SelectedNode = node
-        d.MenuItem2.PerformClick()
+        d.mnuUse.PerformClick()
     End Sub
 
     ''' <summary>A tap at x, y of a control: the mouse button goes up there.</summary>

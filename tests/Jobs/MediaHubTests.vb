@@ -31,7 +31,7 @@ Public Class MediaHubTests
                    Ui.Tap(f.pbHubIcon, 30, 5)
                    f.cmbApp1.SelectedIndex = 2
                    f.txtMHpath.Text = "\Windows\player.lnk"
-                   Ui.OnDialog(Of frmFileSelect)(Sub(d) d.MenuItem1.PerformClick())
+                   Ui.OnDialog(Of frmFileSelect)(Sub(d) d.mnuCancel.PerformClick())
                    f.btnMHAppOpen.PerformClick()
                    Assert.Equal("\Windows\player.lnk", f.txtMHpath.Text)
                    f.mnuSave.PerformClick()

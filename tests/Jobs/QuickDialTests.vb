@@ -56,7 +56,7 @@ Public Class QuickDialTests
                    Phone.Reset()
                    Dim f As Form1 = Phone.Start()
                    Ui.Click(f.pbCubeA0)
-                   f.Button1.PerformClick()
+                   f.btnQDClearcontacts.PerformClick()
                    Assert.All(main.MySettings.QD, Sub(slot) Assert.Equal(0, CInt(slot.currentValue)))
                    Assert.False(f.btnQDviewcontact.Enabled)
                End Sub)

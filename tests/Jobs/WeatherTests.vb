@@ -23,7 +23,7 @@ Public Class WeatherTests
                                          d.cmbCountriesFromFile.SelectedItem = "France"
                                          Assert.Equal({"Paris", "Lyon", "Marseille", "Toulouse"}, Items(d.cmbCitiesFromFile))
                                          d.cmbCitiesFromFile.SelectedIndex = 1
-                                         d.MenuItem2.PerformClick()
+                                         d.mnuSave.PerformClick()
                                      End Sub)
                    Assert.Equal("LYON", f.txtWeatherLocation.Text)
                    Assert.Equal("EUR|FR|FR002|LYON", f.txtWeatherLocationCode.Text)
@@ -42,7 +42,7 @@ Public Class WeatherTests
                    ChooseLocation(f, Sub(d)
                                          d.cmbCountriesFromFile.SelectedItem = "Japan"
                                          d.cmbCitiesFromFile.SelectedIndex = 1
-                                         d.MenuItem2.PerformClick()
+                                         d.mnuSave.PerformClick()
                                      End Sub)
                    f.cmbCelsius.SelectedIndex = 0
                    f.mnuSave.PerformClick()
@@ -67,9 +67,9 @@ Public Class WeatherTests
                    File.Move(cities, cities & ".away")
                    Try
                        ChooseLocation(f, Sub(d)
-                                             d.MenuItem2.PerformClick()
+                                             d.mnuSave.PerformClick()
                                              Assert.Contains("You must choose a city", Ui.Shown.Last())
-                                             d.MenuItem1.PerformClick()
+                                             d.mnuCancel.PerformClick()
                                          End Sub)
                    Finally
                        File.Move(cities & ".away", cities)
@@ -78,10 +78,10 @@ Public Class WeatherTests
                                          d.chkCityCode.Checked = True
                                          d.txtCityName.Text = "Nowhere"
                                          d.txtCityCode.Text = " "
-                                         d.MenuItem2.PerformClick()
+                                         d.mnuSave.PerformClick()
                                          Assert.Contains("You must enter a city name/code", Ui.Shown.Last())
                                          Assert.True(d.Visible)
-                                         d.MenuItem1.PerformClick()
+                                         d.mnuCancel.PerformClick()
                                      End Sub)
                    Assert.Equal("Paris, FR", f.txtWeatherLocation.Text)
                End Sub)
@@ -103,7 +103,7 @@ Public Class WeatherTests
                                              Assert.Equal("New York", d.cmbCity.Text)
                                              d.cmbCountry.SelectedIndex = 1
                                              Assert.Equal({"Toronto", "Vancouver", "Montreal"}, Items(d.cmbCity))
-                                             d.MenuItem2.PerformClick()
+                                             d.mnuSave.PerformClick()
                                          End Sub)
                        Assert.Single(Ui.Shown)
                        Assert.Equal("TORONTO", f.txtWeatherLocation.Text)
