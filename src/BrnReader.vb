@@ -358,7 +358,7 @@ Public Class BrnReader
             ' r2 is the column's distance from the seam, stretched by 1/cos(theta). At the seam r2
             ' is 0, so the strip is full height. Farther columns are inset by s at top and bottom,
             ' which gives the perspective taper.
-            r2 = CType(xDistFromCntrSide2 * zoomFactor, Single)
+            r2 = xDistFromCntrSide2 * zoomFactor
 
             ' Column 1 is the farthest from the seam, so its r2 is the largest. It becomes the
             ' divisor that maps output columns onto source columns 0 to x.
@@ -398,7 +398,7 @@ Public Class BrnReader
 
 
         For xDistFromCntr = 1 To xOffsetSide2
-            r2 = CType(xDistFromCntr * zoomFactor, Single)
+            r2 = xDistFromCntr * zoomFactor
 
             s = r2 * sinThetaFactorA
             pixelStrip = New Rectangle(xOffset + xDistFromCntr, s, 1, y - (s * 2))

@@ -175,7 +175,7 @@ Partial Public Class Form1
         Dim linkpath As String
         Dim selectedMP As Integer
         Try
-            selectedMP = cmbApp1.SelectedIndex.ToString
+            selectedMP = cmbApp1.SelectedIndex
             ' Index 0 means no music player, so no link file is written.
             If selectedMP > 0 Then
                 ic = MySettings.MHicons(0)
