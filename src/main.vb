@@ -1,5 +1,5 @@
 Imports System.Math
-Imports ProcessManager
+Imports TouchSettings.ProcessManager
 Imports System.Runtime.InteropServices
 
 
